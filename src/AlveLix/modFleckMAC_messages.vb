@@ -50,7 +50,7 @@ Module modFleckMAC_messages
 
             Dim SoftwareVersion As String
             SoftwareVersion = PayloadIn(21) & "." & PayloadIn(20) & "." & PayloadIn(19)
-            Dim UnitType As String = AlveLix.modGlobalRoutines.GetUnitTypeDescription((CUInt(PayloadIn(26)) << 24) Or (CUInt(PayloadIn(25)) << 16) Or (CUInt(PayloadIn(24)) << 8) Or (CUInt(PayloadIn(23))))
+            Dim UnitType As String = ValsaZo_Data_View.modGlobalRoutines.GetUnitTypeDescription((CUInt(PayloadIn(26)) << 24) Or (CUInt(PayloadIn(25)) << 16) Or (CUInt(PayloadIn(24)) << 8) Or (CUInt(PayloadIn(23))))
             Dim IdleSleepMinutes As UInt32 = PayloadIn(27)
 
             If isFormLoaded(winAdvancedPanel) Then

@@ -401,9 +401,9 @@ Module modGlobalRoutines
     ''' while the message is on screen.
     ''' </summary>
     Public Sub MyMsg(ByVal message As String, Optional ByVal title As String = Nothing)
-        Dim Frm As New winMsg
+        Dim Frm As New winMsgBox
         If Len(title) > 0 Then Frm.Text = title
-        Frm.lblMessage.Text = message
+        Frm.txtText.Text = message
         Frm.StartPosition = FormStartPosition.CenterScreen
         Frm.Left = winMain.Left + ((winMain.Width - Frm.Width) / 2)
         Frm.Top = winMain.Top + ((winMain.Height - Frm.Height) / 2)

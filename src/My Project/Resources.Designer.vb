@@ -1,0 +1,25 @@
+Namespace My.Resources
+    ''' <summary>
+    ''' The program's own images, read from the embedded Resources.resx.
+    ''' </summary>
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If resourceMan Is Nothing Then
+                    resourceMan = New Global.System.Resources.ResourceManager("Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property magnifier() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("magnifier"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace
