@@ -1,0 +1,94 @@
+
+''' <summary>
+''' Runs test bodies on one long-lived UI thread: the program's default form instances belong to
+''' the thread that made them, as in the program itself.
+''' </summary>
+Public Module UI
+    Private ReadOnly Work As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private UiThread As Thread
+
+    Public Sub Run(body As Action)
+        SyncLock Work
+            If UiThread Is Nothing Then
+                UiThread = New Thread(Sub()
+                                          For Each a In Work.GetConsumingEnumerable()
+                                              a()
+                                          Next
+                                      End Sub)
+                UiThread.IsBackground = True
+                UiThread.SetApartmentState(ApartmentState.STA)
+                UiThread.Start()
+            End If
+        End SyncLock
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEventSlim
+        Work.Add(Sub()
+                     Try
+                         body()
+                     Catch ex As Exception
+                         failure = ex
+                     Finally
+                         done.Set()
+                     End Try
+                 End Sub)
+        done.Wait()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+    End Sub
+
+    ''' <summary>Processes window messages for a while.</summary>
+    Public Sub Pump(ms As Integer)
+        Dim until As Date = Date.Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Thread.Sleep(5)
+        Loop While Date.Now < until
+    End Sub
+
+    ''' <summary>
+    ''' Starts the main window as the program does, with no serial port, and returns it.
+    ''' </summary>
+    Public Function MainWindow() As winMain
+        Dim w = My.MyProject.Forms.winMain
+        If Not w.Visible Then w.Show() : Pump(300)
+        Return w
+    End Function
+
+    ''' <summary>
+    ''' While action runs, each modal window that opens is handed to answer, which closes it; the
+    ''' texts of the message boxes seen are returned.
+    ''' </summary>
+    Public Function AnswerDialogs(action As Action, answer As Action(Of Form)) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim t As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each frm In Application.OpenForms.Cast(Of Form).ToList()
+                                   If frm.Modal AndAlso frm.Visible Then
+                                       Dim field = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       If field IsNot Nothing Then
+                                           seen.Add(CStr(field.GetValue(frm)))
+                                           frm.Close()
+                                       Else
+                                           If answer IsNot Nothing Then answer(frm)
+                                       End If
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+        End Try
+        Return seen
+    End Function
+
+    ''' <summary>Answers a winPassword with the given entry and OK.</summary>
+    Public Function Enter(entry As String) As Action(Of Form)
+        Return Sub(frm)
+                   Dim p = TryCast(frm, winPassword)
+                   If p Is Nothing Then Return
+                   p.txtPassword.Text = entry
+                   p.cmdOK.PerformClick()
+               End Sub
+    End Function
+End Module
