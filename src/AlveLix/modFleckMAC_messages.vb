@@ -265,7 +265,7 @@ Module modFleckMAC_messages
                 winProgress.FinishNow()
                 LoadAdvancedFormForUnit(uid)
             ElseIf Len(GlobalUnitSearch) = 0 And Len(GlobalCodeEntry) > 0 Then
-                If (ActualListenBeforeRadioOffMode = RXMODE_t.NORMAL) Or (RXMODE_t.LONG_CYCLE) Then
+                If (ActualListenBeforeRadioOffMode = RXMODE_t.NORMAL) Or (ActualListenBeforeRadioOffMode = RXMODE_t.LONG_CYCLE) Then
                     GlobalCodeEntry = ""
                     winUnitSearch.Close()
                     winProgress.FinishNow()

@@ -307,7 +307,7 @@ Module modGlobalRoutines
                 System.IO.Directory.CreateDirectory(targetFolder)
             End If
 
-            fs = New FileStream(FullPath, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.Read)
+            fs = New FileStream(FullPath, FileMode.Create, FileAccess.ReadWrite, FileShare.Read)
 
             If fs.CanWrite Then
                 Dim t As New StreamWriter(fs)
