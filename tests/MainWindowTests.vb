@@ -3,6 +3,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub StartsWithTheSavedBaudForcedAndNoPort()
         UI.Run(Sub()
+                   My.MyProject.Forms.winMain = Nothing
                    My.MySettings.Default.LastSerialBaudRate = 9600
                    Dim w = UI.MainWindow()
                    Assert.Equal("Data Logger Config", w.Text)

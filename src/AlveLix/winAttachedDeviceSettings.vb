@@ -1083,7 +1083,7 @@ Public Class winAttachedDeviceSettings
     ''' </summary>
     Private Async Function change_security_key_on_remote_server(serial As String, uid As String, user_key As String) As Task(Of String)
 
-        Dim url As String = "https://data.gateway-portal.example/api/gateway/key_set/"
+        Dim url As String = My.Settings.GatewayKeySetUrl
         Dim api_key As String = "YOUR_API_KEY"
 
         Dim formData As New Dictionary(Of String, String) From {

@@ -265,7 +265,7 @@ Public Class winModbusAdd
             val = &H5
         ElseIf str = "UINT16 DIV10" Then
             val = &HA
-        ElseIf str = "UNIT32 DIV10" Then
+        ElseIf str = "UINT32 DIV10" Then
             val = &HB
         End If
 

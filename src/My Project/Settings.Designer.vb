@@ -89,6 +89,15 @@ Namespace My
                 Me("Log_DarkMode") = value
             End Set
         End Property
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("https://data.gateway-portal.example/api/gateway/key_set/")>
+        Public Property GatewayKeySetUrl() As String
+            Get
+                Return CType(Me("GatewayKeySetUrl"), String)
+            End Get
+            Set(value As String)
+                Me("GatewayKeySetUrl") = value
+            End Set
+        End Property
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>

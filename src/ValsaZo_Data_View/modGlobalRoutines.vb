@@ -1691,7 +1691,7 @@ Module modGlobalRoutines
         Dim l As Integer = Len(dataStr)
         ' Odd-length payloads are rejected after the grid has already been updated, so the return
         ' value reports only on the payload.
-        If l \ 2 * 2 = l Then
+        If (l \ 2) * 2 = l Then
 
             Dim i As Integer
             For i = 0 To l - 1 Step 2

@@ -356,7 +356,7 @@ Partial Class winAdvancedPanel
         Me.TabControl.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.TabControl.Location = New System.Drawing.Point(12, 105)
         Me.TabControl.Name = "TabControl"
-        Me.TabControl.Size = New System.Drawing.Size(736, 483)
+        Me.TabControl.Size = New System.Drawing.Size(836, 483)
         Me.TabControl.TabIndex = 22
         '
         'tabRadio
@@ -375,7 +375,7 @@ Partial Class winAdvancedPanel
         Me.tabRadio.Location = New System.Drawing.Point(4, 22)
         Me.tabRadio.Name = "tabRadio"
         Me.tabRadio.Padding = New System.Windows.Forms.Padding(3)
-        Me.tabRadio.Size = New System.Drawing.Size(728, 457)
+        Me.tabRadio.Size = New System.Drawing.Size(828, 457)
         Me.tabRadio.TabIndex = 0
         Me.tabRadio.Text = "Radio"
         Me.tabRadio.UseVisualStyleBackColor = True
@@ -403,7 +403,7 @@ Partial Class winAdvancedPanel
         Me.tabSettings.Location = New System.Drawing.Point(4, 22)
         Me.tabSettings.Name = "tabSettings"
         Me.tabSettings.Padding = New System.Windows.Forms.Padding(3)
-        Me.tabSettings.Size = New System.Drawing.Size(728, 457)
+        Me.tabSettings.Size = New System.Drawing.Size(828, 457)
         Me.tabSettings.TabIndex = 1
         Me.tabSettings.Text = "Settings"
         Me.tabSettings.UseVisualStyleBackColor = True
@@ -420,7 +420,7 @@ Partial Class winAdvancedPanel
         Me.tabDataLogger.Location = New System.Drawing.Point(4, 22)
         Me.tabDataLogger.Name = "tabDataLogger"
         Me.tabDataLogger.Padding = New System.Windows.Forms.Padding(3)
-        Me.tabDataLogger.Size = New System.Drawing.Size(728, 457)
+        Me.tabDataLogger.Size = New System.Drawing.Size(828, 457)
         Me.tabDataLogger.TabIndex = 2
         Me.tabDataLogger.Text = "Data logger"
         Me.tabDataLogger.UseVisualStyleBackColor = True
@@ -438,7 +438,7 @@ Partial Class winAdvancedPanel
         Me.tabModbus.Location = New System.Drawing.Point(4, 22)
         Me.tabModbus.Name = "tabModbus"
         Me.tabModbus.Padding = New System.Windows.Forms.Padding(3)
-        Me.tabModbus.Size = New System.Drawing.Size(728, 457)
+        Me.tabModbus.Size = New System.Drawing.Size(828, 457)
         Me.tabModbus.TabIndex = 3
         Me.tabModbus.Text = "Modbus"
         Me.tabModbus.UseVisualStyleBackColor = True
@@ -455,7 +455,7 @@ Partial Class winAdvancedPanel
         Me.tabSDI12.Location = New System.Drawing.Point(4, 22)
         Me.tabSDI12.Name = "tabSDI12"
         Me.tabSDI12.Padding = New System.Windows.Forms.Padding(3)
-        Me.tabSDI12.Size = New System.Drawing.Size(728, 457)
+        Me.tabSDI12.Size = New System.Drawing.Size(828, 457)
         Me.tabSDI12.TabIndex = 4
         Me.tabSDI12.Text = "SDI-12"
         Me.tabSDI12.UseVisualStyleBackColor = True
@@ -465,7 +465,7 @@ Partial Class winAdvancedPanel
         Me.tabAccessCodes.Location = New System.Drawing.Point(4, 22)
         Me.tabAccessCodes.Name = "tabAccessCodes"
         Me.tabAccessCodes.Padding = New System.Windows.Forms.Padding(3)
-        Me.tabAccessCodes.Size = New System.Drawing.Size(728, 457)
+        Me.tabAccessCodes.Size = New System.Drawing.Size(828, 457)
         Me.tabAccessCodes.TabIndex = 5
         Me.tabAccessCodes.Text = "Access Codes"
         Me.tabAccessCodes.UseVisualStyleBackColor = True
@@ -1024,7 +1024,7 @@ Partial Class winAdvancedPanel
         Me.dataGridView_Modbus.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colModbusBaud, Me.colModbusParity, Me.colModbusSensorAddress, Me.colModbusFunctionCode, Me.colModbusRegisterAddress, Me.colModbusRegisterCount, Me.colModbusDataType, Me.colModbusDescription})
         Me.dataGridView_Modbus.Location = New System.Drawing.Point(6, 6)
         Me.dataGridView_Modbus.Name = "dataGridView_Modbus"
-        Me.dataGridView_Modbus.Size = New System.Drawing.Size(716, 400)
+        Me.dataGridView_Modbus.Size = New System.Drawing.Size(816, 400)
         Me.dataGridView_Modbus.TabIndex = 0
         '
         'colModbusBaud
@@ -1043,25 +1043,25 @@ Partial Class winAdvancedPanel
         '
         Me.colModbusSensorAddress.HeaderText = "Sensor Address"
         Me.colModbusSensorAddress.Name = "colModbusSensorAddress"
-        Me.colModbusSensorAddress.Width = 75
+        Me.colModbusSensorAddress.Width = 90
         '
         'colModbusFunctionCode
         '
         Me.colModbusFunctionCode.HeaderText = "Function Code"
         Me.colModbusFunctionCode.Name = "colModbusFunctionCode"
-        Me.colModbusFunctionCode.Width = 145
+        Me.colModbusFunctionCode.Width = 150
         '
         'colModbusRegisterAddress
         '
         Me.colModbusRegisterAddress.HeaderText = "Register Address"
         Me.colModbusRegisterAddress.Name = "colModbusRegisterAddress"
-        Me.colModbusRegisterAddress.Width = 85
+        Me.colModbusRegisterAddress.Width = 100
         '
         'colModbusRegisterCount
         '
         Me.colModbusRegisterCount.HeaderText = "Register Count"
         Me.colModbusRegisterCount.Name = "colModbusRegisterCount"
-        Me.colModbusRegisterCount.Width = 80
+        Me.colModbusRegisterCount.Width = 95
         '
         'colModbusDataType
         '
@@ -1152,7 +1152,7 @@ Partial Class winAdvancedPanel
         Me.dataGridView_SDI12.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colSDI12Baud, Me.colSDI12SensorAddress, Me.colSDI12Command, Me.colSDI12DataMask, Me.colSDI12Description})
         Me.dataGridView_SDI12.Location = New System.Drawing.Point(6, 6)
         Me.dataGridView_SDI12.Name = "dataGridView_SDI12"
-        Me.dataGridView_SDI12.Size = New System.Drawing.Size(716, 400)
+        Me.dataGridView_SDI12.Size = New System.Drawing.Size(816, 400)
         Me.dataGridView_SDI12.TabIndex = 0
         '
         'colSDI12Baud
@@ -1257,7 +1257,7 @@ Partial Class winAdvancedPanel
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(760, 600)
+        Me.ClientSize = New System.Drawing.Size(860, 600)
         Me.Controls.Add(Me.TabControl)
         Me.Controls.Add(Me.cmdReadSettings)
         Me.Controls.Add(Me.lblKeepAwakeSecondsLabel)
@@ -1281,7 +1281,7 @@ Partial Class winAdvancedPanel
         Me.Controls.Add(Me.cmdSelectUnit)
         Me.Controls.Add(Me.txtCD)
         Me.Controls.Add(Me.lblUnitIDLabel)
-        Me.MinimumSize = New System.Drawing.Size(776, 639)
+        Me.MinimumSize = New System.Drawing.Size(876, 639)
         Me.Name = "winAdvancedPanel"
         Me.ShowIcon = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
