@@ -53,6 +53,34 @@ Public Module UI
         Return w
     End Function
 
+    ''' <summary>Pumps messages until the condition holds or the time is up.</summary>
+    Public Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 5000) As Boolean
+        Dim until As Date = Date.Now.AddMilliseconds(ms)
+        Do Until condition()
+            If Date.Now > until Then Return False
+            Pump(20)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Starts the main window anew with its saved serial port set to a stand-in's line (named by
+    ''' the environment variable line), as the program starts, and lets the probe of the attached
+    ''' device run; the message boxes it shows are returned.
+    ''' </summary>
+    Public Function Attach(line As String, ByRef w As winMain) As List(Of String)
+        My.MyProject.Forms.winMain = Nothing
+        My.MySettings.Default.LastSerialPortName = Environment.GetEnvironmentVariable(line)
+        Dim started As winMain = Nothing
+        Dim said = AnswerDialogs(Sub()
+                                     started = MainWindow()
+                                     WaitFor(Function() Not started.timSerialTask.Enabled AndAlso started.lblConfigToolStatus.Text <> "", 4000)
+                                     Pump(1500)
+                                 End Sub, Nothing)
+        w = started
+        Return said
+    End Function
+
     ''' <summary>
     ''' While action runs, each modal window that opens is handed to answer, which closes it; the
     ''' texts of the message boxes seen are returned.
@@ -66,7 +94,8 @@ Public Module UI
                                        Dim field = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                        If field IsNot Nothing Then
                                            seen.Add(CStr(field.GetValue(frm)))
-                                           frm.Close()
+                                           Dim yes = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.DialogResult = DialogResult.OK)
+                                           If yes IsNot Nothing Then yes.PerformClick() Else frm.Close()
                                        Else
                                            If answer IsNot Nothing Then answer(frm)
                                        End If
