@@ -3,7 +3,9 @@ Public Class MainWindowTests
     <Fact>
     Public Sub StartsWithTheSavedBaudForcedAndNoPort()
         UI.Run(Sub()
+                   My.MyProject.Forms.winMain.SerialPort1.Close()
                    My.MyProject.Forms.winMain = Nothing
+                   My.MySettings.Default.LastSerialPortName = ""
                    My.MySettings.Default.LastSerialBaudRate = 9600
                    Dim w = UI.MainWindow()
                    Assert.Equal("Data Logger Config", w.Text)

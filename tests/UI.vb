@@ -69,6 +69,7 @@ Public Module UI
     ''' device run; the message boxes it shows are returned.
     ''' </summary>
     Public Function Attach(line As String, ByRef w As winMain) As List(Of String)
+        My.MyProject.Forms.winMain.SerialPort1.Close()
         My.MyProject.Forms.winMain = Nothing
         My.MySettings.Default.LastSerialPortName = Environment.GetEnvironmentVariable(line)
         Dim started As winMain = Nothing
@@ -94,7 +95,7 @@ Public Module UI
                                        Dim field = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                        If field IsNot Nothing Then
                                            seen.Add(CStr(field.GetValue(frm)))
-                                           Dim yes = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.DialogResult = DialogResult.Yes OrElse b.DialogResult = DialogResult.OK)
+                                           Dim yes = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "OK")
                                            If yes IsNot Nothing Then yes.PerformClick() Else frm.Close()
                                        Else
                                            If answer IsNot Nothing Then answer(frm)

@@ -15,6 +15,7 @@ run=$(mktemp -d "${TMPDIR:-/tmp}/datalogger-tests.XXXXXX")
 pids=()
 trap 'kill "${pids[@]}" 2>/dev/null; wait 2>/dev/null; rm -rf "$run"' EXIT
 export SERVER_PORT=${SERVER_PORT:-18090}
+export XDG_DATA_HOME="$run/data"   # saved settings start from their defaults each run
 mono $root/stubs/ServerStandIn/bin/Debug/net48/ServerStandIn.exe "$SERVER_PORT" >"$run/server.log" 2>&1 &
 pids+=($!)
 for kind in config gateway; do
@@ -28,7 +29,7 @@ export DEVICE_CONFIG_TOOL="$run/config-prog" DEVICE_GATEWAY="$run/gateway-prog"
 sleep 1
 
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-LD_PRELOAD="$(cd $root/stubs/bin && pwd)/ptyshim.so" MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
+LD_PRELOAD="$(cd $root/stubs/bin && pwd)/ptyshim.so" MONO_IOMAP=all timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" \
   mono "$runner" bin/Debug/net48/App.Tests.dll -noshadow -parallel none "$@" 2>&1 | tee "$run/out"
 summary=$(grep -E "Total: [0-9]+" "$run/out" | tail -n 1)
 [ -n "$summary" ] || { echo "0 passed, 1 failed"; exit 1; }

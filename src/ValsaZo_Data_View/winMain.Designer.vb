@@ -585,6 +585,7 @@ Partial Class winMain
         Me.dataGridView.AllowUserToResizeRows = False
         Me.dataGridView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dataGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colID, Me.colType, Me.colSignal, Me.colSupply, Me.colExtSupply, Me.colState, Me.colDateTime})
+        Me.dataGridView.ContextMenuStrip = Me.ContextMenuStrip_Grid
         Me.dataGridView.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dataGridView.Location = New System.Drawing.Point(0, 25)
         Me.dataGridView.Margin = New System.Windows.Forms.Padding(6, 8, 6, 8)
