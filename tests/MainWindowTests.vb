@@ -69,6 +69,7 @@ Public Class MainWindowTests
         UI.Run(Sub()
                    Dim log = My.MyProject.Forms.winLog
                    log.Show()
+                   Assert.True(UI.RightClickOpensItsMenu(log.txt))
                    Dim wrap = My.MySettings.Default.Log_WordWrap
                    log.WordWrapToolStripMenuItem.PerformClick()
                    Assert.Equal(Not wrap, My.MySettings.Default.Log_WordWrap)

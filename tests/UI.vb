@@ -121,4 +121,21 @@ Public Module UI
                    p.cmdOK.PerformClick()
                End Sub
     End Function
+
+    ''' <summary>
+    ''' Hands the box the message a right click makes (WM_CONTEXTMENU) and says whether its
+    ''' ContextMenuStrip opened.
+    ''' </summary>
+    Public Function RightClickOpensItsMenu(box As TextBox) As Boolean
+        ' Under Mono the box's own Cut/Copy/Paste menu would open (and wait) instead: it must be gone.
+        Dim own = GetType(Control).GetField("context_menu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        If own IsNot Nothing AndAlso own.GetValue(box) IsNot Nothing Then Return False
+        Dim m = Message.Create(box.Handle, &H7B, box.Handle, New IntPtr(-1))
+        GetType(TextBox).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, New Object() {m})
+        Pump(100)
+        Dim opened = box.ContextMenuStrip.Visible
+        box.ContextMenuStrip.Close()
+        Pump(50)
+        Return opened
+    End Function
 End Module

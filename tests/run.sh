@@ -18,6 +18,11 @@ export SERVER_PORT=${SERVER_PORT:-18090}
 export XDG_DATA_HOME="$run/data"   # saved settings start from their defaults each run
 mono $root/stubs/ServerStandIn/bin/Debug/net48/ServerStandIn.exe "$SERVER_PORT" >"$run/server.log" 2>&1 &
 pids+=($!)
+# TLS on 127.0.0.1:443 in front of it, for the data gateway's Test Remote Connection (https, no port).
+$root/stubs/serve-tls.sh "$SERVER_PORT" >"$run/tls.log" 2>&1 &
+pids+=($!)
+for i in $(seq 100); do grep -q '^serve-tls: https' "$run/tls.log" && break; kill -0 $! 2>/dev/null || break; sleep 0.1; done
+grep -q '^serve-tls: https' "$run/tls.log" || cat "$run/tls.log" >&2
 for kind in config gateway; do
   socat pty,raw,echo=0,link="$run/$kind-prog" pty,raw,echo=0,link="$run/$kind-dev" &
   pids+=($!)

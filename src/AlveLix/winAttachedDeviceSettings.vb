@@ -1068,7 +1068,7 @@ Public Class winAttachedDeviceSettings
 
         ' change_security_key_on_remote_server returns exactly "success" on success and otherwise
         ' the server body or an exception message, which is shown to the user.
-        If result.Contains("success") Then
+        If result = "success" Then
             MyMsgBox("SUCCESS!" & vbCrLf & vbCrLf & "Security key changed in the unit and on the remote server.", vbInformation, "Success")
         Else
             MyMsgBox("Failed to change security key on remote server: " & result,
