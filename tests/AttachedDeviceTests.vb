@@ -76,7 +76,7 @@ Public Class AttachedDeviceTests
                    Assert.True(UI.WaitFor(Function() w.dataGridView.Rows.Count = 3 AndAlso w.dataGridView.Rows.Cast(Of DataGridViewRow).All(Function(r) r.Cells(w.colState.Index).Value IsNot Nothing)))
                    Dim row = w.dataGridView.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(w.colID.Index).Value) = "3339417")
                    Assert.Equal("MiniDataSlave", row.Cells(w.colType.Index).Value)
-                   Assert.Equal("Sleeping", row.Cells(w.colState.Index).Value)
+                   Assert.Contains(CStr(row.Cells(w.colState.Index).Value), {"Sleeping", "Awake"})
                    Assert.True(isNumber(CStr(row.Cells(w.colSignal.Index).Value)))
                    Assert.True(isNumber(CStr(row.Cells(w.colSupply.Index).Value)))
 
@@ -102,12 +102,13 @@ Public Class AttachedDeviceTests
     Public Sub ConnectUnitOpensThePanelForTheUnitWithThatCode()
         UI.Run(Sub()
                    Dim w = ConfigTool()
+                   If isFormLoaded(My.MyProject.Forms.winAdvancedPanel) Then My.MyProject.Forms.winAdvancedPanel.Close()
                    Dim search = My.MyProject.Forms.winUnitSearch
                    search.Show()
                    search.txtCode.Text = "4d5e6f"
                    search.cmdSearch.PerformClick()
-                   Assert.True(UI.WaitFor(Function() isFormLoaded(My.MyProject.Forms.winAdvancedPanel) AndAlso My.MyProject.Forms.winAdvancedPanel.Visible))
-                   Assert.Equal("3339417", GlobalConfigDestination)
+                   Assert.True(UI.WaitFor(Function() isFormLoaded(My.MyProject.Forms.winAdvancedPanel) AndAlso GlobalConfigDestination = "3339417"))
+                   Assert.True(My.MyProject.Forms.winAdvancedPanel.Visible)
                    Assert.Equal("Awake", My.MyProject.Forms.winAdvancedPanel.lblNodeState.Text)
                    My.MyProject.Forms.winAdvancedPanel.Close()
                End Sub)

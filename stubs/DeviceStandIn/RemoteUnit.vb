@@ -112,11 +112,12 @@ Public Class RemoteUnit
                 ok = v.Length = 4 Or v.Length = 8
                 If ok Then ClockOffset = U32(v, 0) - UnixNow()
                 If ok And v.Length = 8 Then TimeZone = CInt(U32(v, 4) - If(v(4) >= &H80, 4294967296L, 0L))
-            Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_GET_FBP : reply = Join(BE(Frequency, 4), BE(DataRate, 4), {PowerMw})
+            Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_GET_FBP : reply = Join(BE(Frequency, 4), BE(DataRate, 4), {PowerIndex()})
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_FBP
-                ' frequency, data rate, power (mW) and, optionally, a period in seconds
-                ok = v.Length = 9 Or v.Length = 13
-                If ok Then Frequency = U32(v, 0) : DataRate = U32(v, 4) : PowerMw = v(8)
+                ' frequency, data rate, power index (0-3: 1, 5, 25, 100 mW, as the program's
+                ' Remote_FBP sends it) and, optionally, a period in seconds
+                ok = (v.Length = 9 Or v.Length = 13) AndAlso v(8) <= 3
+                If ok Then Frequency = U32(v, 0) : DataRate = U32(v, 4) : PowerMw = {1, 5, 25, 100}(v(8))
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_GET_UNIT_NAME : reply = System.Text.Encoding.ASCII.GetBytes(Name)
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_UNIT_NAME : Name = System.Text.Encoding.ASCII.GetString(v)
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_CODE_1 : ok = v.Length = 3 : If ok Then Code = ToHex(v)
@@ -222,12 +223,15 @@ Public Class RemoteUnit
     ''' Stores a bus-config row in the layout the program writes (modModbusConfigTree /
     ''' modSDI12ConfigTree ...DataViewRowToInstruction), from the mode byte on: the mode (0 Modbus,
     ''' 1 SDI-12) becomes the unit's bus mode, the next byte is the row index. Row 0 starts the
-    ''' table afresh, so a table written row by row is what a later read returns. Returns the
-    ''' index the row went to (past the end: the next one), or -1 for a row it cannot read.
+    ''' table afresh, so a table written row by row is what a later read returns. winModbusAdd's
+    ''' fixed 13-byte table-add record (no parity or name; its index byte is always 0) is added at
+    ''' the end instead, so each entry of a preset is kept. Returns the index the row went to
+    ''' (past the end: the next one), or -1 for a row it cannot read.
     ''' </summary>
     Private Function StoreRow(v() As Byte) As Integer
         Dim row() As Byte
         If v.Length < 2 OrElse v(0) > 1 Then Return -1
+        Dim add As Boolean = v(0) = LOGGER_BUS_MODE.LOGGER_BUS_MODE_MODBUS AndAlso v.Length = 11
         If v(0) = LOGGER_BUS_MODE.LOGGER_BUS_MODE_MODBUS Then
             ' index, baud(2), address, function, register(2), count(2), data type [, parity, name length, name]
             If v.Length < 11 Then Return -1
@@ -244,8 +248,8 @@ Public Class RemoteUnit
         End If
 
         Dim table As List(Of Byte()) = Tables(v(0))
-        If v(1) = 0 Then table.Clear()
-        If v(1) < table.Count Then table(v(1)) = row Else table.Add(row)
+        If v(1) = 0 And Not add Then table.Clear()
+        If v(1) < table.Count And Not add Then table(v(1)) = row Else table.Add(row)
         row(1) = CByte(table.IndexOf(row))
         BusMode = v(0)
         Return row(1)
@@ -362,14 +366,13 @@ Public Class RemoteUnit
 
     ''' <summary>The long unit config (modFleckMAC_messages.Received_Logger_Unit_Config, after &amp;H21 &amp;H14).</summary>
     Private Function UnitConfig() As Byte()
-        Dim powerIndex As Integer = If(PowerMw <= 1, 0, If(PowerMw <= 5, 1, If(PowerMw <= 25, 2, 3)))
         Dim b As New List(Of Byte)
         b.AddRange(BE(UnitType, 2))
         b.AddRange(BE(SoftwareId, 4))
         b.AddRange(Software)
         b.AddRange(BE(Frequency, 4))
         b.AddRange(BE(SyncWord, 2))
-        b.Add(CByte((powerIndex << 6) Or (CInt(Battery * 10) And &H3F)))
+        b.Add(CByte((PowerIndex() << 6) Or (CInt(Battery * 10) And &H3F)))
         b.Add(CByte(Temperature * 2 + 50))
         b.Add(CByte(ExtSupply * 10))
         b.AddRange(BE(CUInt(UnixNow() + ClockOffset), 4))
@@ -390,6 +393,11 @@ Public Class RemoteUnit
         b.AddRange(BE(Serial, 4))
         b.Add(SampleSynchronised)
         Return b.ToArray
+    End Function
+
+    ''' <summary>The radio power as the index (0-3) the unit config and FBP messages carry.</summary>
+    Private Function PowerIndex() As Byte
+        Return CByte(If(PowerMw <= 1, 0, If(PowerMw <= 5, 1, If(PowerMw <= 25, 2, 3))))
     End Function
 
     ''' <summary>A Modbus row as the program writes it, from the mode byte (0) on.</summary>
