@@ -61,35 +61,17 @@ Public Class GatewayTests
     End Sub
 
     ''' <summary>
-    ''' Runs action while answering its modal windows: a message box with OK (its text is kept), a
-    ''' winUserInput with entry and OK (kept as "[title]"); waits until count of them were seen.
+    ''' Runs action while answering its modal windows (UI.AnswerDialogs), a winUserInput with entry
+    ''' and OK (kept as "[title]"); waits until count of them were seen.
     ''' </summary>
     Private Shared Function Answer(action As Action, Optional entry As String = "", Optional count As Integer = 0) As List(Of String)
-        Dim seen As New List(Of String)
-        Dim t As New Windows.Forms.Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Visible).ToList()
-                                   Dim text = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                   Dim input = TryCast(frm, winUserInput)
-                                   If text IsNot Nothing Then
-                                       seen.Add(CStr(text.GetValue(frm)))
-                                       frm.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
-                                   ElseIf input IsNot Nothing Then
-                                       seen.Add("[" & input.Text & "]")
-                                       input.txtValue.Text = entry
-                                       input.cmdOK.PerformClick()
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-            UI.WaitFor(Function() seen.Count >= count, 15000)
-            UI.Pump(200)
-        Finally
-            t.Stop()
-        End Try
-        Return seen
+        Return UI.AnswerDialogs(action, Sub(frm, seen)
+                                            Dim input = TryCast(frm, winUserInput)
+                                            If input Is Nothing Then Return
+                                            seen.Add("[" & input.Text & "]")
+                                            input.txtValue.Text = entry
+                                            input.cmdOK.PerformClick()
+                                        End Sub, count)
     End Function
 
     Private Const Confirm As String = "You are about to change the security key in the unit."

@@ -83,10 +83,11 @@ Public Module UI
     End Function
 
     ''' <summary>
-    ''' While action runs, each modal window that opens is handed to answer, which closes it; the
-    ''' texts of the message boxes seen are returned.
+    ''' While action runs, each message box is answered Yes or OK and its text kept, and each other
+    ''' modal window is handed to answer, which closes it and may note it; when count is given, the
+    ''' wait goes on until that many were seen. What was seen is returned.
     ''' </summary>
-    Public Function AnswerDialogs(action As Action, answer As Action(Of Form)) As List(Of String)
+    Public Function AnswerDialogs(action As Action, answer As Action(Of Form, List(Of String)), Optional count As Integer = 0) As List(Of String)
         Dim seen As New List(Of String)
         Dim t As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
@@ -98,7 +99,7 @@ Public Module UI
                                            Dim yes = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes" OrElse b.Text.Replace("&", "") = "OK")
                                            If yes IsNot Nothing Then yes.PerformClick() Else frm.Close()
                                        Else
-                                           If answer IsNot Nothing Then answer(frm)
+                                           If answer IsNot Nothing Then answer(frm, seen)
                                        End If
                                    End If
                                Next
@@ -106,6 +107,7 @@ Public Module UI
         t.Start()
         Try
             action()
+            If count > 0 AndAlso WaitFor(Function() seen.Count >= count, 15000) Then Pump(200)
         Finally
             t.Stop()
         End Try
@@ -113,8 +115,8 @@ Public Module UI
     End Function
 
     ''' <summary>Answers a winPassword with the given entry and OK.</summary>
-    Public Function Enter(entry As String) As Action(Of Form)
-        Return Sub(frm)
+    Public Function Enter(entry As String) As Action(Of Form, List(Of String))
+        Return Sub(frm, seen)
                    Dim p = TryCast(frm, winPassword)
                    If p Is Nothing Then Return
                    p.txtPassword.Text = entry

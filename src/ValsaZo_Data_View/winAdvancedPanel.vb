@@ -58,15 +58,25 @@ Public Class winAdvancedPanel
     End Function
 
     ''' <summary>
-    ''' Sends the table rows one at a time, stopping at a row that does not convert or gets no reply.
+    ''' Sends a checked table's rows one at a time, stopping at a row that does not convert or gets
+    ''' no reply.
     ''' </summary>
-    Private Function WriteTableRow(instruction As Byte(), rowIndex As Integer) As Boolean
-        If instruction.Length = 0 Then
-            MyMsgBox("Row " & (rowIndex + 1) & " could not be converted", MsgBoxStyle.Exclamation)
-            Return False
+    Private Sub WriteTable(valid As Boolean, errorText As String, rowCount As Integer, convert As Func(Of Integer, Byte()), name As String)
+        If Not valid Then
+            MyMsgBox(If(errorText = "", "The " & name & " table is empty", errorText), MsgBoxStyle.Exclamation)
+            Exit Sub
         End If
-        Return Request(instruction)
-    End Function
+
+        For rowIndex As Integer = 0 To rowCount - 1
+            Dim instruction As Byte() = convert(rowIndex)
+            If instruction.Length = 0 Then
+                MyMsgBox("Row " & (rowIndex + 1) & " could not be converted", MsgBoxStyle.Exclamation)
+                Exit Sub
+            End If
+            If Not Request(instruction) Then Exit Sub
+        Next
+        MyMsgBox("The " & name & " table was written to the unit")
+    End Sub
 
     '---- Timers ----
 
@@ -186,15 +196,8 @@ Public Class winAdvancedPanel
 
     Private Sub cmdModbusWrite_Click(sender As Object, e As EventArgs) Handles cmdModbusWrite.Click
         Dim errorText As String = ""
-        If Not DataGridView_Modbus_Validate(errorText) Then
-            MyMsgBox(If(errorText = "", "The Modbus table is empty", errorText), MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
-
-        For rowIndex As Integer = 0 To dataGridView_Modbus.Rows.Count - 1
-            If Not WriteTableRow(ConvertModbusDataViewRowToInstruction(rowIndex), rowIndex) Then Exit Sub
-        Next
-        MyMsgBox("The Modbus table was written to the unit")
+        Dim valid As Boolean = DataGridView_Modbus_Validate(errorText)
+        WriteTable(valid, errorText, dataGridView_Modbus.Rows.Count, AddressOf ConvertModbusDataViewRowToInstruction, "Modbus")
     End Sub
 
     ''' <summary>
@@ -236,15 +239,8 @@ Public Class winAdvancedPanel
 
     Private Sub cmdSDI12Write_Click(sender As Object, e As EventArgs) Handles cmdSDI12Write.Click
         Dim errorText As String = ""
-        If Not DataGridView_SDI12_Validate(errorText) Then
-            MyMsgBox(If(errorText = "", "The SDI-12 table is empty", errorText), MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
-
-        For rowIndex As Integer = 0 To dataGridView_SDI12.Rows.Count - 1
-            If Not WriteTableRow(ConvertSDI12DataViewRowToInstruction(rowIndex), rowIndex) Then Exit Sub
-        Next
-        MyMsgBox("The SDI-12 table was written to the unit")
+        Dim valid As Boolean = DataGridView_SDI12_Validate(errorText)
+        WriteTable(valid, errorText, dataGridView_SDI12.Rows.Count, AddressOf ConvertSDI12DataViewRowToInstruction, "SDI-12")
     End Sub
 
     ''' <summary>
