@@ -122,6 +122,46 @@ Public Class GatewayTests
     End Sub
 
     <Fact>
+    Public Sub WriteAllWritesOnlyWhatWasRead()
+        WithWindow(Sub(s)
+                       ' The blank form writes nothing.
+                       Assert.Equal({"Please read the unit settings first."}, Answer(Sub() s.cmdWriteAll.PerformClick()))
+                       Assert.Equal("Gateway North", Ask("ATUNAME?"))
+                       ' An unset socket shows "Not set" and stays unset.
+                       Ask("ATSOCKET1=")
+                       ReadAll(s)
+                       Assert.Equal("Not set", s.txtCellularDataServerSocket.Text)
+                       s.cmdWriteAll.PerformClick()
+                       Settled(s)
+                       Assert.Equal("", Ask("ATSOCKET1?"))
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReadAllShowsWhatShortRepliesHold()
+        WithWindow(Sub(s)
+                       Ask("ATSOFT=1.1.5")
+                       Ask("ATSUPPLIES=ERROR")
+                       ReadAll(s)
+                       Assert.Equal({"1.1.5", "", ""}, {s.txtMainSoftware.Text, s.txtFleckSoftware.Text, s.txtBatteryVotlage.Text})
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WakeProgressFillsOverALongWait()
+        UI.Run(Sub()
+                   Dim p As New winProgress
+                   Dim wait = p.StartProgressBar(200000, "Waking unit...")
+                   Dim tick = GetType(winProgress).GetMethod("timTick_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                   For i = 1 To 200000 \ 500    ' the ticks of 200 s
+                       If p.IsDisposed Then Exit For
+                       tick.Invoke(p, {Nothing, EventArgs.Empty})
+                   Next
+                   Assert.True(UI.WaitFor(Function() wait.IsCompleted, 2000))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SetSecurityKeySendsItToTheGatewayThenTheServer()
         WithWindow(Sub(s)
                        ReadAll(s)

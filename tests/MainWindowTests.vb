@@ -55,6 +55,12 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub UpdateCheckOrdersVersionsPartByPart()
+        Assert.True(CheckNewerVersion("1.9.5", "1.10.0"))
+        Assert.False(CheckNewerVersion("1.10.0", "1.9.5"))
+    End Sub
+
+    <Fact>
     Public Sub ClearTableEmptiesTheGrid()
         UI.Run(Sub()
                    Dim w = UI.MainWindow()

@@ -228,7 +228,11 @@ Module SerialPort
                 .SerialPort1.BaudRate = baud
                 My.Settings.LastSerialBaudRate = baud
                 My.Settings.Save()
-                If blnWasOpen Then .SerialPort1.Open()
+                ' A failed reopen here is tried again below, where its error is shown.
+                Try
+                    If blnWasOpen Then .SerialPort1.Open()
+                Catch
+                End Try
 
                 UpdateSerialPortStatus()
                 Try

@@ -110,7 +110,7 @@ Public Class clsINI
             Else
 
                 ' Is a line so is it a section heading
-                If Mid(arrLines(i), 1, 1) = "[" And Mid(arrLines(i), Len(arrLines(i)), 1) = "]" Then
+                If Mid(arrLines(i), 1, 1) = "[" AndAlso Mid(arrLines(i), Len(arrLines(i)), 1) = "]" Then
                     ' Yes - but is it the end of the archive section?
                     If bInCorrectSection Then
                         ' Yes - not there
@@ -174,7 +174,7 @@ Public Class clsINI
             Else
 
                 ' Is a line so is it a section heading
-                If Mid(arrLines(i), 1, 1) = "[" And Mid(arrLines(i), Len(arrLines(i)), 1) = "]" Then
+                If Mid(arrLines(i), 1, 1) = "[" AndAlso Mid(arrLines(i), Len(arrLines(i)), 1) = "]" Then
                     ' Yes - but is it the end of the archive section?
                     If bInCorrectSection Then
                         ' Yes - not there
@@ -224,7 +224,7 @@ Public Class clsINI
         For i = 0 To UBound(arrLines)
 
             ' If found the end section marker (assuming was in it!)
-            If Mid(arrLines(i), 1, 1) = "[" And Mid(arrLines(i), Len(arrLines(i)), 1) = "]" Then
+            If Mid(arrLines(i), 1, 1) = "[" AndAlso Mid(arrLines(i), Len(arrLines(i)), 1) = "]" Then
                 ' Yes
 
                 If lCount = Index Then
@@ -372,8 +372,8 @@ Public Class clsINI
             End If
         End If
 
-        ' iLines is set here to the highest index of the array.
-        iLines = UBound(arrLines)
+        ' iLines is set here to the number of lines, as LoadFile leaves it.
+        iLines = UBound(arrLines) + 1
 
         Return True
 
@@ -420,10 +420,11 @@ Public Class clsINI
                 iCounter = iCounter + 1
 
                 ' See if we hit the next section or the end of the file
-                If (Mid(arrLines(i), 1, 1) = "[" And Mid(arrLines(i), Len(arrLines(i)), 1) = "]") Or
+                If (Mid(arrLines(i), 1, 1) = "[" AndAlso Mid(arrLines(i), Len(arrLines(i)), 1) = "]") Or
                     i = UBound(arrLines) Then
 
-                    If i = UBound(arrLines) Then
+                    ' A heading on the last line is the next section's and stays.
+                    If i = UBound(arrLines) And Not (Mid(arrLines(i), 1, 1) = "[" AndAlso Mid(arrLines(i), Len(arrLines(i)), 1) = "]") Then
                         ' Add on extra if hit end of file on last line
                         iCounter = iCounter + 1
 
@@ -438,6 +439,10 @@ Public Class clsINI
                 End If
 
             Next i
+
+            ' Only a heading on the last line gets here: it is removed alone.
+            RemoveLines(iLocation, 1)
+            DeleteSection = True
 
         End If
 
@@ -480,7 +485,7 @@ Public Class clsINI
             Next i
 
             ReDim Preserve arrLines(UBound(arrLines) - NumberToRemove)
-            iLines = UBound(arrLines)
+            iLines = UBound(arrLines) + 1
 
         End If
 
@@ -680,6 +685,12 @@ Public Class clsINI
             SaveFile = True
 
         Catch ex As Exception
+            ' The writer is closed after a failed write too; a failure while closing still gives
+            ' False.
+            Try
+                If outFile IsNot Nothing Then outFile.Close()
+            Catch
+            End Try
             SaveFile = False
         End Try
 
@@ -752,6 +763,9 @@ Public Class clsINI
             Loop
             objReader.Close()
         End Using
+
+        ' An empty file leaves no lines; an empty array keeps UBound working, as in CreateNewFile.
+        If arrLines Is Nothing Then ReDim arrLines(-1)
 
         bLoaded = True
         LoadFile = True

@@ -300,8 +300,8 @@ Module modSDI12ConfigTree
         Dim sNameLabel As String
 
         Try
-            ' The sensor address is read without a null check, so an empty address cell throws and
-            ' returns an empty array through the Catch. The label uses CStr, which turns a missing
+            ' The sensor address is read without a null check, so an address cell with no value
+            ' throws and returns an empty array through the Catch (an empty text is refused below). The label uses CStr, which turns a missing
             ' value into "".
             sBaud = winAdvancedPanel.dataGridView_SDI12.Item(winAdvancedPanel.colSDI12Baud.Index, RowIndex).Value?.ToString
             sSensorAddress = winAdvancedPanel.dataGridView_SDI12.Item(winAdvancedPanel.colSDI12SensorAddress.Index, RowIndex).Value.ToString
@@ -326,8 +326,9 @@ Module modSDI12ConfigTree
         End If
 
         'Sensor Address
-        Dim vSensorAddress As Byte = CByte(Asc(sSensorAddress))
-        If vSensorAddress >= 0 Then Instruction(6) = vSensorAddress : nBytesChecksum = nBytesChecksum + 1
+        ' An empty address gives -1, which leaves the field count short.
+        Dim vSensorAddress As Integer = If(Len(sSensorAddress) > 0, Asc(sSensorAddress), -1)
+        If vSensorAddress >= 0 Then Instruction(6) = CByte(vSensorAddress) : nBytesChecksum = nBytesChecksum + 1
 
         'Command string
         Dim vCommands As String = sCommand
@@ -363,7 +364,9 @@ Module modSDI12ConfigTree
             ReDim Preserve Instruction(idx + Len(sNameLabel))
             Instruction(idx) = CByte(Len(sNameLabel))
             For i As Integer = 0 To Len(sNameLabel) - 1
-                Instruction(idx + i + 1) = CByte(Asc(sNameLabel.Substring(i, 1)))
+                ' A character that does not fit in one byte goes as "?".
+                Dim vCode As Integer = Asc(sNameLabel.Substring(i, 1))
+                Instruction(idx + i + 1) = CByte(If(vCode >= 0 And vCode <= 255, vCode, Asc("?")))
             Next i
         End If
 

@@ -31,10 +31,9 @@ Module modUpdates
 
     Public Function CheckNewerVersion(ByVal Currentversion As String, ByVal LatestVersion As String) As Boolean
         Currentversion = Left(Currentversion, 9)
-        Currentversion = Replace(Currentversion, ".", Nothing)
-        LatestVersion = Replace(LatestVersion, ".", Nothing)
-        If isNumber(LatestVersion) And isNumber(Currentversion) Then
-            If CDbl(LatestVersion) <> CDbl(Currentversion) Then
+        LatestVersion = Left(LatestVersion, 9)
+        If isNumber(Replace(LatestVersion, ".", Nothing)) And isNumber(Replace(Currentversion, ".", Nothing)) Then
+            If VersionNumber(LatestVersion) > VersionNumber(Currentversion) Then
                 CheckNewerVersion = True
             Else
                 CheckNewerVersion = False
@@ -42,6 +41,17 @@ Module modUpdates
         Else
             CheckNewerVersion = False
         End If
+    End Function
+
+    ''' <summary>
+    ''' A dotted version as one number that orders as the versions do: each of the first four parts
+    ''' takes five digits and a missing part counts as 0, so "1.10" is above "1.9.5".
+    ''' </summary>
+    Private Function VersionNumber(ByVal Version As String) As Decimal
+        Dim strParts() As String = Split(Version, ".")
+        For intPart As Integer = 0 To 3
+            VersionNumber = VersionNumber * 100000D + If(intPart <= UBound(strParts), CDec(Val(strParts(intPart))), 0D)
+        Next
     End Function
 
     Public Function DetectLatestItem(ByVal SearchItem As String) As clsLatestItem
@@ -165,6 +175,7 @@ Next_Firmware:
 
     Public Sub CheckForGUIUpdates(Optional ByVal VerbalWarnings As Boolean = True)
         Dim strProgramToRun As String = ""
+        Dim strArguments As String = ""
 
         GetLatestVersions()
 
@@ -179,14 +190,14 @@ Next_Firmware:
                     Log("[Current GUI: " & Application.ProductVersion & "]" & vbCrLf)
                     Log("[Latest GUI: " & .Version & "]" & vbCrLf)
                     Dim strVersion As String
-                    Dim lngCurrentVersion As Int64 = 0
-                    Dim lngLatestVersion As Int64 = 0
+                    Dim lngCurrentVersion As Decimal = 0
+                    Dim lngLatestVersion As Decimal = 0
                     strVersion = Application.ProductVersion.Replace(".", "")
                     If isNumber(strVersion) Then
-                        lngCurrentVersion = strVersion
+                        lngCurrentVersion = VersionNumber(Application.ProductVersion)
                         strVersion = .Version.Replace(".", "")
                         If isNumber(strVersion) Then
-                            lngLatestVersion = strVersion
+                            lngLatestVersion = VersionNumber(.Version)
                         Else
                             lngLatestVersion = 0
                             lngCurrentVersion = 0
@@ -195,7 +206,7 @@ Next_Firmware:
                     If Application.ProductVersion.Substring(Application.ProductVersion.Length - 2, 2) = "99" Then
                         If MyMsgBox("You are using a test version of this GUI." & ControlChars.NewLine & ControlChars.NewLine & "Would you like to install the latest released version instead?" & ControlChars.NewLine & "(Version: " & .Version & ")", vbYesNo + vbQuestion, "Updates available") = vbYes Then
                             If .WebBased Then
-                                strProgramToRun = "explorer.exe " & LatestGUI.Location & LatestGUI.FileName
+                                strProgramToRun = "explorer.exe" : strArguments = Chr(34) & Replace(LatestGUI.Location & LatestGUI.FileName, Chr(34), "%22") & Chr(34)
                             Else
                                 If Len(Dir(LatestGUI.Location & LatestGUI.FileName)) > 0 Then
                                     strProgramToRun = LatestGUI.Location & LatestGUI.FileName
@@ -207,7 +218,7 @@ Next_Firmware:
                     ElseIf lngCurrentVersion < lngLatestVersion Then
                         If .WebBased Then
                             If MyMsgBox("There is a new version of this GUI available on our website." & ControlChars.NewLine & ControlChars.NewLine & "Version: " & .Version & " (~" & .Size & ")" & ControlChars.NewLine & ControlChars.NewLine & "Would you like to download this now?", vbYesNo + vbQuestion, "Updates available") = vbYes Then
-                                strProgramToRun = "explorer.exe " & LatestGUI.Location & LatestGUI.FileName
+                                strProgramToRun = "explorer.exe" : strArguments = Chr(34) & Replace(LatestGUI.Location & LatestGUI.FileName, Chr(34), "%22") & Chr(34)
                             End If
                         Else
                             If MyMsgBox("There is a new version of this GUI available." & ControlChars.NewLine & ControlChars.NewLine & "Version: " & .Version & ControlChars.NewLine & ControlChars.NewLine & "Would you like to install this now?", vbYesNo + vbQuestion, "Updates available") = vbYes Then
@@ -227,7 +238,9 @@ Next_Firmware:
                     End If
 
                     If Len(strProgramToRun) > 0 Then
-                        Shell(strProgramToRun, AppWinStyle.NormalFocus)
+                        ' The program and its argument go separately, so the listed text can only name
+                        ' the page or file, never another command.
+                        Process.Start(New ProcessStartInfo(strProgramToRun, strArguments) With {.UseShellExecute = False})
                         End
                     End If
                 Else

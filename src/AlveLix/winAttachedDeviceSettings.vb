@@ -210,13 +210,14 @@ Public Class winAttachedDeviceSettings
         ' Write the Cellular Access Technology
         Dim communication_method As String = cmbCellularAccessTechnology.Text
         communication_method = encode_URAT_data(communication_method)
-        ' Written on every call, whatever the mode; "LTE-M; 2G" is sent as "AT+URAT=7,9".
-        AttachedDevice_Command("AT+URAT=" & communication_method, 1000)
+        ' Written whenever one is shown, whatever the mode; "LTE-M; 2G" is sent as "AT+URAT=7,9".
+        If Len(communication_method) > 0 Then AttachedDevice_Command("AT+URAT=" & communication_method, 1000)
 
         ' Write the Cellular Data Server Socket
         If txtCellularDataServerSocket.Enabled Then
             Dim socket_text As String = txtCellularDataServerSocket.Text.Trim()
-            If Len(socket_text) > 0 Then
+            ' "Not set" is what ReadAll shows for an empty socket, so it is written back as empty.
+            If Len(socket_text) > 0 AndAlso socket_text <> "Not set" Then
                 AttachedDevice_Command("ATSOCKET1=" & socket_text, 1000)
             Else
                 ' An empty or blank socket field sends the command with no value.
@@ -280,6 +281,11 @@ Public Class winAttachedDeviceSettings
     End Sub
 
     Private Sub cmdWriteAll_Click(sender As Object, e As EventArgs) Handles cmdWriteAll.Click
+        ' A form that no Read All has filled would write its blanks over the unit's settings.
+        If txtUID.Text = "" Then
+            MyMsgBox("Please read the unit settings first.", vbExclamation, "Error")
+            Exit Sub
+        End If
         WriteAll()
         ' Reading straight after the write shows what the unit actually stored, including values
         ' it rejected.
@@ -480,10 +486,12 @@ Public Class winAttachedDeviceSettings
         Sleep(1000)
         AttachedDevice_Command("ATGWTQ", 1000)
         Dim serial As String = txtSerial.Text.Trim()
-        ' If the displayed serial starts with "0x" it is converted through Hex2Dec; otherwise the
-        ' text shown is used as it stands.
+        ' The box holds hex, with or without "0x", so the server is asked about the serial in the
+        ' decimal form that cmdSetSecurityKey_Click sends it.
         If serial.StartsWith("0x") Then
             serial = Hex2Dec(serial.Substring(2))
+        Else
+            serial = Hex2Dec(serial)
         End If
         UpdatedAtSerial = serial.ToString()
 
@@ -895,10 +903,11 @@ Public Class winAttachedDeviceSettings
 
         ' Software numbers
         Dim software_numbers() As String = Split(AttachedDevice_GetSoftware(), ";")
-        ' The software reply must have at least two ';'-separated parts, main then radio; a part
-        ' holding a comma shows only its second field, so "a,1.2;b,3.4" displays 1.2 and 3.4.
+        ' The software reply has two ';'-separated parts, main then radio (a reply without one
+        ' shows no radio number); a part holding a comma shows only its second field, so
+        ' "a,1.2;b,3.4" displays 1.2 and 3.4.
         Dim main_software_number As String = software_numbers(0)
-        Dim fleck_software_number As String = software_numbers(1)
+        Dim fleck_software_number As String = If(UBound(software_numbers) >= 1, software_numbers(1), "")
         If UBound(main_software_number.Split(",")) > 0 Then
             main_software_number = main_software_number.Split(",")(1)
         End If
@@ -943,7 +952,8 @@ Public Class winAttachedDeviceSettings
         communication_method = AttachedDevice_Command("AT+URAT?", 1000)
         Dim urat_error As Boolean = (communication_method = "ERROR") Or (communication_method = "LTE ASLEEP")
         communication_method = decode_URAT_data(communication_method)
-        cmbCellularAccessTechnology.Text = communication_method
+        ' An error or asleep reply is not shown, so Write All cannot send it back.
+        If Not urat_error Then cmbCellularAccessTechnology.Text = communication_method
 
         ' Remote data server socket connection
         Dim cell_data_server_socket As String
@@ -987,25 +997,28 @@ Public Class winAttachedDeviceSettings
 
         ' Voltages and stuff
         Dim items() As String = Split(AttachedDevice_Command("ATSUPPLIES?", 1000), ",")
-        ' The supplies reply must have at least eight comma-separated fields; fields 0, 1, 2 and 4
-        ' are thousandths, so 3712 shows as 3.71, and field 3 is shown unscaled.
-        Dim BatteryVoltage As Double = items(0) / 1000
-        Dim BatteryVoltageOffload As Double = items(1) / 1000
-        Dim ExternalVoltage As Double = items(2) / 1000
-        Dim BatteryChargeCurrent As Double = items(3)
-        Dim InternalSolarVoltage As Double = items(4) / 1000
-        ' Fields 5 to 7 are flags: any non-zero value shows "Yes".
-        Dim ChargingActive As Boolean = items(5) <> 0
-        Dim InternalSolarConnectorMated As Boolean = items(6) <> 0
-        Dim ExternalSupplyPresent As Boolean = items(7) <> 0
+        ' A unit that does not answer leaves the supply boxes blank.
+        If UBound(items) >= 7 Then
+            ' The supplies reply has at least eight comma-separated fields; fields 0, 1, 2 and 4
+            ' are thousandths, so 3712 shows as 3.71, and field 3 is shown unscaled.
+            Dim BatteryVoltage As Double = items(0) / 1000
+            Dim BatteryVoltageOffload As Double = items(1) / 1000
+            Dim ExternalVoltage As Double = items(2) / 1000
+            Dim BatteryChargeCurrent As Double = items(3)
+            Dim InternalSolarVoltage As Double = items(4) / 1000
+            ' Fields 5 to 7 are flags: any non-zero value shows "Yes".
+            Dim ChargingActive As Boolean = items(5) <> 0
+            Dim InternalSolarConnectorMated As Boolean = items(6) <> 0
+            Dim ExternalSupplyPresent As Boolean = items(7) <> 0
 
-        txtBatteryVotlage.Text = Format(BatteryVoltage, "0.00")
-        txtExternalVoltage.Text = Format(ExternalVoltage, "0.00")
-        txtBatteryVoltageOffload.Text = Format(BatteryVoltageOffload, "0.00")
-        txtBatteryChargeCurrent.Text = Format(BatteryChargeCurrent, "0")
-        txtChargingActive.Text = If(ChargingActive, "Yes", "No")
-        txtInternalSolarConnectorMated.Text = If(InternalSolarConnectorMated, "Yes", "No")
-        txtExternalSupplyPresent.Text = If(ExternalSupplyPresent, "Yes", "No")
+            txtBatteryVotlage.Text = Format(BatteryVoltage, "0.00")
+            txtExternalVoltage.Text = Format(ExternalVoltage, "0.00")
+            txtBatteryVoltageOffload.Text = Format(BatteryVoltageOffload, "0.00")
+            txtBatteryChargeCurrent.Text = Format(BatteryChargeCurrent, "0")
+            txtChargingActive.Text = If(ChargingActive, "Yes", "No")
+            txtInternalSolarConnectorMated.Text = If(InternalSolarConnectorMated, "Yes", "No")
+            txtExternalSupplyPresent.Text = If(ExternalSupplyPresent, "Yes", "No")
+        End If
 
         txtRTCC.Text = get_rtcc_status_string()
 

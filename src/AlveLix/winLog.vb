@@ -70,17 +70,18 @@ Public Class winLog
     End Sub
 
     Private Sub SaveToFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaveToFileToolStripMenuItem.Click
-        Dim sfile As New SaveFileDialog
+        Using sfile As New SaveFileDialog
 
-        sfile.Filter = "txt files (*.txt)|*.txt"
-        sfile.RestoreDirectory = True
-        sfile.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-        sfile.FileName = "log.txt"
+            sfile.Filter = "txt files (*.txt)|*.txt"
+            sfile.RestoreDirectory = True
+            sfile.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+            sfile.FileName = "log.txt"
 
-        ' If the dialog is cancelled, nothing is written.
-        If sfile.ShowDialog = Windows.Forms.DialogResult.OK Then
-            SaveTextFile(txt.Text, sfile.FileName, "")
-        End If
+            ' If the dialog is cancelled, nothing is written.
+            If sfile.ShowDialog = Windows.Forms.DialogResult.OK Then
+                SaveTextFile(txt.Text, sfile.FileName, "")
+            End If
+        End Using
     End Sub
 End Class
 End Namespace

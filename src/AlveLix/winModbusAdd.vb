@@ -238,7 +238,7 @@ Public Class winModbusAdd
         ElseIf str = "WRITE_HOLDING_REGISTER" Then
             val = &H6
         ElseIf str = "WRITE_HOLDING_REGISTERS" Then
-            val = &H16
+            val = &H10
         ElseIf str = "CUSTOM_TIME_DELAY" Then
             val = &HFE
         End If
@@ -611,12 +611,13 @@ Public Class winModbusAdd
 
     Private Sub cmbFunctionCode_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFunctionCode.SelectedIndexChanged
 
-        ' Compares the selected item with Contains against the description text for each
-        ' MODBUS_READ_TYPE value, which decides the fields the current function code uses.
+        ' The code of the selected item (get_function_code) is compared with each MODBUS_READ_TYPE
+        ' value, which decides the fields the current function code uses.
         Dim str As String = cmbFunctionCode.Items(cmbFunctionCode.SelectedIndex).ToString
 
         'remove things if I/O
-        If str.Contains(get_function_code_description(MODBUS_READ_TYPE.WRITE_HOLDING_REGISTER)) Then
+        If get_function_code(str) = MODBUS_READ_TYPE.WRITE_HOLDING_REGISTER Then
+            Me.lblRegisterAddress.Text = "Register Address"
             Me.txtBaud.Visible = True
             Me.lblBaudRate.Visible = True
             Me.txtSensorAddress.Visible = True
@@ -640,7 +641,7 @@ Public Class winModbusAdd
             Me.txtData.Visible = True
             Me.lblData.Visible = True
 
-        ElseIf str.Contains(get_function_code_description(MODBUS_READ_TYPE.CUSTOM_TIME_DELAY)) Then
+        ElseIf get_function_code(str) = MODBUS_READ_TYPE.CUSTOM_TIME_DELAY Then
 
             ' For a delay, the register address box holds the period in milliseconds and every
             ' other field is hidden. Setting it to 1000 overwrites any address typed before the
@@ -664,8 +665,8 @@ Public Class winModbusAdd
 
         Else
 
-            ' Any read restores the address label, re-enables the count that a write locked, and
-            ' hides the data field, which only writes use.
+            ' Any read restores the address label, re-enables the count and data type that a write
+            ' locked, and hides the data field, which only writes use.
             Me.lblRegisterAddress.Text = "Register Address"
 
             Me.txtBaud.Visible = True
@@ -674,6 +675,7 @@ Public Class winModbusAdd
             Me.lblSensorAddress.Visible = True
 
             Me.txtRegisterCount.Enabled = True
+            Me.cmbDataType.Enabled = True
             Me.txtRegisterCount.Visible = True
             Me.lblRegisterCount.Visible = True
             Me.cmbDataType.Visible = True

@@ -3,15 +3,14 @@ Namespace AlveLix
 ''' Shows a small progress window that can close itself in three ways: a timeout that restarts on
 ''' every Percentage update, a one-shot delayed finish, or an immediate close. From load, the
 ''' timeout timer and a three-second bring-to-front timer run. StartProgressBar instead fills the
-''' bar over a set time. It disables the timeout, derives a per-tick step from the shared interval
-''' and the duration, then awaits a TaskCompletionSource that the tick handler completes when the
-''' bar is full.
+''' bar over a set time. It disables the timeout and keeps the duration, then awaits a
+''' TaskCompletionSource that the tick handler completes when the bar is full; each tick sets the
+''' bar to the share of the duration that has passed.
 ''' </summary>
 Public Class winProgress
     Private _percentage As Integer = 0
     Private _totalScrollperiod As UInteger = 0
     Private interval As Integer = 500 ' Timer interval in milliseconds
-    Private progressStep As Integer ' Calculated step for progress bar
     Private elapsedTime As Integer = 0 'Tracks the elapsed time
     Private tcs As TaskCompletionSource(Of Boolean) 'TaskCompletionSource for signaling when progress is complete
 
@@ -73,6 +72,7 @@ Public Class winProgress
 
     Public Sub SetScrollPeriod(Period As UInteger)
         _totalScrollperiod = Period
+        elapsedTime = 0
         timTick.Enabled = True
     End Sub
 
@@ -84,8 +84,8 @@ Public Class winProgress
         'Increment the elapsed time
         elapsedTime += interval
 
-        ' Increment the progress bar
-        Dim newValue As Integer = Math.Min(ProgressBar.Value + progressStep, ProgressBar.Maximum)
+        ' The bar shows the share of the scroll period that has passed
+        Dim newValue As Integer = Math.Min(CInt(ProgressBar.Maximum * elapsedTime / _totalScrollperiod), ProgressBar.Maximum)
         ' The clamp above makes a final step that would pass Maximum land exactly on it, so the
         ' completion check below fires.
         ProgressBar.Value = newValue
@@ -96,7 +96,7 @@ Public Class winProgress
             timTick.Stop()
 
             ' Set the result of the TaskCompletionSource to true
-            tcs.TrySetResult(True)
+            tcs?.TrySetResult(True)
 
             ' Close the form
             Me.Close()
@@ -104,8 +104,8 @@ Public Class winProgress
     End Sub
 
     ''' <summary>
-    ''' For example, a duration of 3000 ms gives CInt(100 * 500 / 3000) = 17 per 500 ms tick, so the
-    ''' bar fills after six ticks, about 3 s, with the last step clamped from 102 to 100.
+    ''' For example, a duration of 3000 ms shows 17, 33, 50, 67, 83 and 100 on the 500 ms ticks, so
+    ''' the bar fills after six ticks, about 3 s; a duration of minutes fills the same way.
     ''' </summary>
     Public Async Function StartProgressBar(duration As Integer, title As String) As Task
         ' Set the form title
@@ -125,8 +125,8 @@ Public Class winProgress
         'Reset the elapsed time
         elapsedTime = 0
 
-        ' Calculate the step size per tick
-        progressStep = CInt(ProgressBar.Maximum * interval / duration)
+        ' The ticks fill the bar over the duration
+        _totalScrollperiod = duration
 
         ' Configure and start the timer
         timTick.Interval = interval

@@ -16,8 +16,8 @@
 ''' Heartbeat: the data gateway, on ATGWTQ with its cellular module on (ATGSMEN 1), sends
 '''   GET http://HOST:PORT/api/gateway/heartbeat/?serial=SERIAL
 ''' to the HOST:PORT in its ATSOCKET1 setting (at start SERVER, default 127.0.0.1:8080), where
-''' SERIAL is its ATSERIAL value without the "0x", as the program's settings window shows it and
-''' asks /api/gateway/updated/ about it.
+''' SERIAL is its ATSERIAL value in decimal, as the program's settings window asks
+''' /api/gateway/updated/ about it (and sends it to key_set).
 ''' </summary>
 Module DeviceStandIn
 
@@ -203,6 +203,7 @@ Module DeviceStandIn
         End If
         Dim serial As String = State("SERIAL")
         If serial.StartsWith("0x") Then serial = serial.Substring(2)
+        serial = CStr(Convert.ToInt64(serial, 16))
         Dim url As String = "http://" & socket & "/api/gateway/heartbeat/?serial=" & Uri.EscapeDataString(serial)
         ThreadPool.QueueUserWorkItem(Sub()
                                          Try
