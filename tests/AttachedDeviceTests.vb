@@ -237,6 +237,8 @@ Public Class AttachedDeviceTests
                    w.ViewLogToolStripMenuItem.PerformClick()
                    Ask("ATSOFT?")
                    Assert.Contains("ATSOFT?" & vbCrLf & "2.1.3" & vbCrLf, My.MyProject.Forms.winLog.txt.Text)
+                   Assert.True(IsFormOpen("winLog"))
+                   Assert.False(IsFormOpen("winUnitSearch"))
                    w.ClearLogToolStripMenuItem.PerformClick()
                    Assert.Equal("", My.MyProject.Forms.winLog.txt.Text)
                    My.MyProject.Forms.winLog.Close()

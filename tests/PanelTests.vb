@@ -109,6 +109,9 @@ Public Class PanelTests
             p.txtSoftwareVersion.Text = ""
             Assert.Empty(Click(p.cmdPing))
             Assert.Equal("2.1.3", p.txtSoftwareVersion.Text)
+            ' a version field with the top bit set is a build number
+            Assert.True(RPING("RPING:3339332,-68,-71,3.61,0,0,0,0x80000123,0,0"))
+            Assert.Equal("build 291", p.txtSoftwareVersion.Text)
         End Sub)
     End Sub
 
@@ -144,6 +147,11 @@ Public Class PanelTests
             p.txtF.Text = ""
             Click(p.cmdReadFrequency)
             Assert.Equal("869.575 MHz", p.txtF.Text)
+            p.cmbFrequency.Text = "869.5 mhz"
+            Assert.Equal({"The unit's frequency was set to 869.5 mhz"}, Click(p.cmdSetFrequency))
+            ' the unit NAKs a frequency outside its bands
+            p.cmbFrequency.Text = "100.000 MHz"
+            Assert.Equal({"The unit's frequency could not be set"}, Click(p.cmdSetFrequency))
         End Sub)
     End Sub
 
@@ -157,6 +165,9 @@ Public Class PanelTests
             Assert.Equal({"The unit's frequency, data rate and power were set"}, Click(p.cmdSetFBP))
             p.cmbRADIOBAUD.Text = ""
             Assert.Equal({"Choose a frequency and a data rate"}, Click(p.cmdSetFBP))
+            p.cmbFrequency.Text = "100.000 MHz"
+            p.cmbRADIOBAUD.Text = "2400"
+            Assert.Equal({"The unit's frequency, data rate and power could not be set"}, Click(p.cmdSetFBP))
             p.txtF.Text = ""
             Click(p.cmdReadFrequency)
             Assert.Equal("869.425 MHz", p.txtF.Text)
@@ -187,8 +198,8 @@ Public Class PanelTests
     Public Sub EraseRunsToCompletionAndEmptiesTheLogger()
         UI.Run(Sub()
             Dim p = Panel()
-            p.lblDataLoggerConfigNakMsg.Visible = False
-            Dim said = Click(p.cmdLoggerErase, Function() p.lblDataLoggerConfigNakMsg.Visible)
+            p.lblDataLoggerConfigNakMsg.Visible = True    ' a success hides the NAK message
+            Dim said = Click(p.cmdLoggerErase, Function() Not p.lblDataLoggerConfigNakMsg.Visible)
             Assert.Equal({"The erase process can take upto 30 seconds"}, said)
             Assert.False(p.timDataloggerEraseTimer.Enabled)
             Click(p.cmdReadSettings)
@@ -298,6 +309,23 @@ Public Class PanelTests
             Assert.Equal("Level", Cells(g, 0)(7))
             Assert.Equal({"19200", "N", "0x02", "Read Holding Registers", "0x0000", "2", "FLOAT", ""}, Cells(g, 1))
             Assert.Equal("0x0002", Cells(g, 2)(4))
+        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ModbusAddFieldsFollowTheFunctionCode()
+        UI.Run(Sub()
+            Dim p = Panel()
+            Click(p.cmdModbusAddSensor)
+            Dim a = My.MyProject.Forms.winModbusAdd
+            UI.Pump(300)
+            a.cmbFunctionCode.SelectedItem = "WRITE_HOLDING_REGISTER"
+            Assert.False(a.cmbDataType.Enabled)
+            Assert.True(a.txtData.Visible)
+            a.cmbFunctionCode.SelectedItem = "READ_COILS"
+            Assert.True(a.cmbDataType.Enabled)
+            Assert.False(a.txtData.Visible)
+            a.Close()
         End Sub)
     End Sub
 
@@ -437,6 +465,11 @@ Public Class PanelTests
             ' a time delay: the period in the register field, no baud or count
             ModbusGrid("2.1.3", "0", "O", "0x01", "Time Delay", "2000", "3", "UINT32 DIV10", "")
             Assert.Equal(Bytes(&H21, 8, 0, 1, 0, 0, 1, &HFE, 7, &HD0, 0, 0, &HB, 2, 0), ConvertModbusDataViewRowToInstruction(1))
+            ' a single register write keeps the value in the count column; a multiple write is code 16
+            ModbusGrid("2.1.3", "9600", "N", "0x01", "Write Holding Register", "0x0010", "1", "UINT16", "")
+            Assert.Equal(Bytes(&H21, 8, 0, 1, &H25, &H80, 1, 6, 0, &H10, 0, 1, 2, 0, 0), ConvertModbusDataViewRowToInstruction(1))
+            ModbusGrid("2.1.3", "9600", "N", "0x01", "Write Holding Registers", "0x0010", "2", "UINT16", "")
+            Assert.Equal(Bytes(&H21, 8, 0, 1, &H25, &H80, 1, &H10, 0, &H10, 0, 2, 2, 0, 0), ConvertModbusDataViewRowToInstruction(1))
             Assert.True(DataGridView_Modbus_Validate(""))
         End Sub)
     End Sub
@@ -486,6 +519,8 @@ Public Class PanelTests
             Sdi12Grid("9600")
             Assert.Empty(ConvertSDI12DataViewRowToInstruction(1))
             Sdi12Grid("1200", "0", "DABCDE")
+            Assert.Empty(ConvertSDI12DataViewRowToInstruction(1))
+            Sdi12Grid("1200", "")
             Assert.Empty(ConvertSDI12DataViewRowToInstruction(1))
         End Sub)
     End Sub

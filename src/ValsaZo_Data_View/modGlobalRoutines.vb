@@ -537,6 +537,7 @@ Module modGlobalRoutines
         gfx.Dispose()
 
         bmp.Save(filename & ".png", Drawing.Imaging.ImageFormat.Png)
+        bmp.Dispose()
 
     End Sub
 
@@ -813,6 +814,7 @@ Module modGlobalRoutines
         End If
 
         WaitForExpectedRemoteResponse(Timeout_ms)
+        Return ExpectedRemoteResponse_Received
 
     End Function
 
@@ -860,7 +862,8 @@ Module modGlobalRoutines
 
         WaitForACKResponse()
 
-        Return ACK_response_received Or ExpectedRemoteResponse_Received
+        ' ACK_response_received is 1 for an ACK and -1 for a NAK, so only 1 counts as success.
+        Return ACK_response_received = 1 Or ExpectedRemoteResponse_Received
 
     End Function
 
@@ -873,7 +876,7 @@ Module modGlobalRoutines
         Dim Frequency As UInteger = 0
 
         If s.ToUpper.Contains("MHZ") Then
-            Frequency = CDbl(Replace(s, "MHz", "").Trim) * 1000000
+            Frequency = CDbl(Replace(s, "MHz", "", Compare:=CompareMethod.Text).Trim) * 1000000
         Else
             If Len(s) = 6 AndAlso isInteger(s) Then
                 Frequency = CUInt(s)
@@ -916,7 +919,7 @@ Module modGlobalRoutines
 
             WaitForACKResponse(3000)
 
-            If ACK_response_received Then Return True
+            If ACK_response_received = 1 Then Return True
         End If
 
         Return False
@@ -1175,7 +1178,7 @@ Module modGlobalRoutines
         Cmd("AT&Y8", "OK")
         WaitForResponse(250)
         ' Have to read OK or not tiemd out
-        Return AT_timed_out  ' Hmm, not OK
+        Return Not AT_timed_out
 
     End Function
 
@@ -1188,7 +1191,7 @@ Module modGlobalRoutines
         AttachedDevice_UnLock()
         Cmd("ATHWID=" & value, "OK")
         WaitForResponse(250)
-        Return AT_timed_out
+        Return Not AT_timed_out
 
     End Function
 
@@ -1198,7 +1201,7 @@ Module modGlobalRoutines
         Cmd("ATRESTART", "OK")
         WaitForResponse(250)
         ' Have to read OK or not tiemd out
-        Return AT_timed_out  ' Hmm, not OK
+        Return Not AT_timed_out
 
     End Function
 
@@ -1232,7 +1235,7 @@ Module modGlobalRoutines
             End If
         Next
 
-        If Application.OpenForms.OfType(Of winLog).Any Then Return True
+        If win IsNot Nothing Then Return True
 
     End Function
 
@@ -1529,11 +1532,11 @@ Module modGlobalRoutines
                             line &= q(i)
                         Next
                     ElseIf (Hex2Dec(q(0)) And &H80) > 0 Then
-                        line = "build " & CType(Hex2Dec(line) And (UInt32.MaxValue >> 1), UInteger).ToString
+                        line = "build " & CType(Convert.ToUInt32(line, 16) And (UInt32.MaxValue >> 1), UInteger).ToString
                     Else
                         line = ""
                         For i = 0 To UBound(q)
-                            If i > 1 Then line &= "."
+                            If i > 0 Then line &= "."
                             line &= q(i)
                         Next
                     End If
@@ -1879,7 +1882,7 @@ Module modGlobalRoutines
 
         winAdvancedPanel.timDataloggerEraseTimer.Enabled = False
 
-        winAdvancedPanel.lblDataLoggerConfigNakMsg.Visible = True
+        winAdvancedPanel.lblDataLoggerConfigNakMsg.Visible = False
         winAdvancedPanel.RDLCONFIG_Group.Enabled = True
     End Sub
     ''' <summary>
@@ -2579,7 +2582,7 @@ Module modGlobalRoutines
         Dim offset_str As String = ""
         If offset.TotalHours >= 0 Then offset_str = "+"
 
-        Return Format(Date.Now, ISO8601_DATE_STRING_FORMAT) & offset_str & String.Format("{0:00}", offset.TotalHours) & ":" & String.Format("{0:00}", offset.TotalHours * 60 - offset.TotalMinutes)
+        Return Format(Date.Now, ISO8601_DATE_STRING_FORMAT) & offset_str & String.Format("{0:00}", offset.Hours) & ":" & String.Format("{0:00}", Math.Abs(offset.Minutes))
     End Function
 
     ''' <summary>
@@ -2617,7 +2620,7 @@ Module modGlobalRoutines
         Dim offset_str As String = ""
         If offset.TotalSeconds >= 0 Then offset_str = "+"
 
-        Convert_EpochTimezoneOffsetToISO8601Offset_String = offset_str & String.Format("{0:00}", offset.TotalHours) & ":" & String.Format("{0:00}", offset.TotalHours * 60 - offset.TotalMinutes)
+        Convert_EpochTimezoneOffsetToISO8601Offset_String = offset_str & String.Format("{0:00}", offset.Hours) & ":" & String.Format("{0:00}", Math.Abs(offset.Minutes))
 
     End Function
 
@@ -2834,13 +2837,14 @@ Module modGlobalRoutines
                 str = UCase(str)
                 Dim l As Integer = Len(str)
                 Dim c As Char
-                For i = 0 To l
+                For i = 0 To l - 1
                     c = str.Substring(i, 1)
                     If ishex AndAlso Not isHexChar(c) Then ishex = False
                     If isdecimal AndAlso Not isDecimalChar(c) Then isdecimal = False
-                    If Not ishex Or Not isdecimal Then Exit For
+                    If Not ishex And Not isdecimal Then Exit For
                 Next
-                If ishex Then
+                ' Empty text is neither, and falls to the failed CUInt below.
+                If ishex AndAlso l > 0 Then
                     result = Hex2Dec(str)
                 ElseIf isdecimal Then
                     result = CUInt(str)

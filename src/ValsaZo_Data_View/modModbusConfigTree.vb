@@ -201,9 +201,9 @@ Module modModbusConfigTree
     End Function
     ''' <summary>
     ''' Reverse of get_function_code_description, using exact, case-sensitive string matches. Any
-    ''' other text returns 0, which the packer treats as a missing function code. &amp;H16 is
-    ''' decimal 22, matching MODBUS_FUNCTION_CODE_WRITE_MULTIPLE_HOLDING_REGISTERS, and &amp;HFE is
-    ''' 254, the time-delay code.
+    ''' other text returns 0, which the packer treats as a missing function code. &amp;H10 is
+    ''' decimal 16, Modbus's write multiple registers, matching
+    ''' MODBUS_FUNCTION_CODE_WRITE_MULTIPLE_HOLDING_REGISTERS, and &amp;HFE is 254, the time-delay code.
     ''' </summary>
     Private Function get_function_code(ByVal str As String) As Byte
         get_function_code = 0
@@ -218,7 +218,7 @@ Module modModbusConfigTree
         ElseIf (str = "Write Holding Register") Then
             get_function_code = &H6
         ElseIf (str = "Write Holding Registers") Then
-            get_function_code = &H16
+            get_function_code = &H10
         ElseIf (str = "Time Delay") Then
             get_function_code = &HFE
         End If
@@ -374,8 +374,12 @@ Module modModbusConfigTree
             ' changed here.
             If (FunctionCode = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_WRITE_SINGLE_HOLDING_REGISTER) Then
                 Dim Data As Integer = convert_number(CustomDelayStr)
-                payload(0 + 10) = CByte(Data >> 8)
-                payload(0 + 11) = CByte(Data And &HFF)
+                ' With no value (-1) the bytes keep the grid count, where a row read back from the
+                ' unit shows the value it writes.
+                If Data >= 0 Then
+                    payload(0 + 10) = CByte(Data >> 8)
+                    payload(0 + 11) = CByte(Data And &HFF)
+                End If
             End If
 
             ' Parity and the label are appended only when the version text read from the panel is
@@ -395,7 +399,9 @@ Module modModbusConfigTree
                 payload(0 + 13) = CByte(Parity)
                 payload(0 + 14) = CByte(Len(NameLabel))
                 For CharIndex As Integer = 0 To Len(NameLabel) - 1
-                    payload(0 + 15 + CharIndex) = CByte(Asc(NameLabel.Substring(CharIndex, 1)))
+                    ' A character that does not fit in one byte goes as "?".
+                    Dim CharCode As Integer = Asc(NameLabel.Substring(CharIndex, 1))
+                    payload(0 + 15 + CharIndex) = CByte(If(CharCode >= 0 And CharCode <= 255, CharCode, Asc("?")))
                 Next
             End If
 
@@ -551,7 +557,7 @@ Module modModbusConfigTree
         MODBUS_FUNCTION_CODE_READ_MULTIPLE_HOLDING_REGISTERS = 3
         MODBUS_FUNCTION_CODE_READ_INPUT_REGISTER = 4
         MODBUS_FUNCTION_CODE_WRITE_SINGLE_HOLDING_REGISTER = 6
-        MODBUS_FUNCTION_CODE_WRITE_MULTIPLE_HOLDING_REGISTERS = 22
+        MODBUS_FUNCTION_CODE_WRITE_MULTIPLE_HOLDING_REGISTERS = 16
         MODBUS_FUNCTION_CODE_CUSTOM_TIME_DELAY = 254
     End Enum
     ''' <summary>

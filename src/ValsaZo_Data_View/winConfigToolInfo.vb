@@ -80,10 +80,10 @@ Public Class winConfigToolInfo
             Try
                 tstring = AttachedDevice.Frequency
                 ' "MHz" is stripped so either form parses; a value of "869450000" becomes 869.45
-                ' and shows as "869.450MHz". If the text will not convert, the catch shows it raw
-                ' with "Hz" appended.
+                ' and shows as "869.450MHz", as does "869.45MHz". If the text will not convert, the
+                ' catch shows it raw with "Hz" appended.
                 Dim tnum As Double = CDbl(tstring.Replace("MHz", ""))
-                tnum /= 1000000
+                If Not tstring.Contains("MHz") Then tnum /= 1000000
                 tstring = Format(tnum, "000.000") & "MHz"
             Catch
                 tstring = AttachedDevice.Frequency & "Hz"

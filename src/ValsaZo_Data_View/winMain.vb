@@ -107,9 +107,10 @@ Public Class winMain
     End Sub
 
     ''' <summary>
-    ''' DataReceived fires on a serial worker thread. Invoke runs RxData on the UI thread and blocks
-    ''' until it returns, so RxData may touch controls; any exception raised in between is written
-    ''' to the log.
+    ''' DataReceived fires on a serial worker thread. BeginInvoke queues RxData for the UI thread
+    ''' without waiting, so RxData may touch controls and a port closed on the UI thread meanwhile
+    ''' cannot deadlock with this thread; RxData then runs only while the port is still open, and
+    ''' any exception raised in between is written to the log.
     ''' </summary>
     Private Sub SerialPort1_DataReceived(sender As Object, e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
 
@@ -120,7 +121,13 @@ Public Class winMain
                 Return ' forget it
             End If
 
-            Invoke(New EventHandler(AddressOf RxData))
+            BeginInvoke(Sub()
+                            Try
+                                If SerialPort1.IsOpen Then RxData(Me, EventArgs.Empty)
+                            Catch ex As Exception
+                                Log(ex.Message)
+                            End Try
+                        End Sub)
 
         Catch ex As Exception
             Log(ex.Message)

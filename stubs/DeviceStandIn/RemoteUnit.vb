@@ -99,7 +99,7 @@ Public Class RemoteUnit
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_GET_POWER_LEVEL : reply = {PowerMw}
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_POWER_LEVEL : ok = v.Length = 1 : If ok Then PowerMw = v(0)
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_GET_FREQUENCY : reply = BE(Frequency, 4)
-            Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_FREQUENCY : ok = v.Length = 4 : If ok Then Frequency = U32(v, 0)
+            Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_FREQUENCY : ok = v.Length = 4 AndAlso InBand(U32(v, 0)) : If ok Then Frequency = U32(v, 0)
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_OVERAIR_BAUD : ok = v.Length = 4 : If ok Then DataRate = U32(v, 0)
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_GET_FRAC_OFFSET : reply = BE(CUInt(FracOffset And &HFFFFFFFFL), 4)
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_FRAC_OFFSET : ok = v.Length = 4 : If ok Then FracOffset = CInt(U32(v, 0) - If(v(0) >= &H80, 4294967296L, 0L))
@@ -116,7 +116,7 @@ Public Class RemoteUnit
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_FBP
                 ' frequency, data rate, power index (0-3: 1, 5, 25, 100 mW, as the program's
                 ' Remote_FBP sends it) and, optionally, a period in seconds
-                ok = (v.Length = 9 Or v.Length = 13) AndAlso v(8) <= 3
+                ok = (v.Length = 9 Or v.Length = 13) AndAlso v(8) <= 3 AndAlso InBand(U32(v, 0))
                 If ok Then Frequency = U32(v, 0) : DataRate = U32(v, 4) : PowerMw = {1, 5, 25, 100}(v(8))
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_GET_UNIT_NAME : reply = System.Text.Encoding.ASCII.GetBytes(Name)
             Case FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_UNIT_NAME : Name = System.Text.Encoding.ASCII.GetString(v)
@@ -393,6 +393,11 @@ Public Class RemoteUnit
         b.AddRange(BE(Serial, 4))
         b.Add(SampleSynchronised)
         Return b.ToArray
+    End Function
+
+    ''' <summary>The radio's two bands, 863-870 MHz and 902-928 MHz; a frequency outside them gets NAK.</summary>
+    Private Shared Function InBand(hz As UInteger) As Boolean
+        Return (hz >= 863000000UI And hz <= 870000000UI) Or (hz >= 902000000UI And hz <= 928000000UI)
     End Function
 
     ''' <summary>The radio power as the index (0-3) the unit config and FBP messages carry.</summary>
