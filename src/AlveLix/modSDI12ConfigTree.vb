@@ -301,8 +301,8 @@ Module modSDI12ConfigTree
 
         Try
             ' The sensor address is read without a null check, so an address cell with no value
-            ' throws and returns an empty array through the Catch (an empty text is refused below). The label uses CStr, which turns a missing
-            ' value into "".
+            ' throws and returns an empty array through the Catch (an empty text is refused below).
+            ' The label uses CStr, which turns a missing value into "".
             sBaud = winAdvancedPanel.dataGridView_SDI12.Item(winAdvancedPanel.colSDI12Baud.Index, RowIndex).Value?.ToString
             sSensorAddress = winAdvancedPanel.dataGridView_SDI12.Item(winAdvancedPanel.colSDI12SensorAddress.Index, RowIndex).Value.ToString
             sCommand = winAdvancedPanel.dataGridView_SDI12.Item(winAdvancedPanel.colSDI12Command.Index, RowIndex).Value?.ToString

@@ -203,7 +203,8 @@ Module modModbusConfigTree
     ''' Reverse of get_function_code_description, using exact, case-sensitive string matches. Any
     ''' other text returns 0, which the packer treats as a missing function code. &amp;H10 is
     ''' decimal 16, Modbus's write multiple registers, matching
-    ''' MODBUS_FUNCTION_CODE_WRITE_MULTIPLE_HOLDING_REGISTERS, and &amp;HFE is 254, the time-delay code.
+    ''' MODBUS_FUNCTION_CODE_WRITE_MULTIPLE_HOLDING_REGISTERS, and &amp;HFE is 254, the time-delay
+    ''' code.
     ''' </summary>
     Private Function get_function_code(ByVal str As String) As Byte
         get_function_code = 0
