@@ -85,20 +85,20 @@ Module SerialPort
     End Sub
 
     Public Sub spAddAvailableCOMPorts()
-        Dim Port As ToolStripMenuItem = winMain.menuSetup
-        spRemoveCOMMenus(Port)
+        Dim mnuSetup As ToolStripMenuItem = winMain.menuSetup
+        spRemoveCOMMenus(mnuSetup)
         Dim AvailablePorts As ReadOnlyCollection(Of String) = My.Computer.Ports.SerialPortNames
         Dim mnuItem As ToolStripMenuItem
         Dim PortNMListTemp(AvailablePorts.Count - 1) As String
         Dim PortNMList(AvailablePorts.Count - 1) As String
         Dim spComparer As New COMPortComparer
-        Dim AvailableCOM As String
-        Dim AllValidChars As Boolean = True
+        Dim strCurChar As String
+        Dim blnValidChar As Boolean = True
         Dim ValidCOM As String = ""
 
         If AvailablePorts.Count = 0 Then
             mnuItem = New ToolStripMenuItem("No COM Ports Found")
-            Port.DropDownItems.Insert(0, mnuItem)
+            mnuSetup.DropDownItems.Insert(0, mnuItem)
         Else
             With winMain.SerialPort1
                 Try
@@ -114,23 +114,23 @@ Module SerialPort
                     ValidCOM = ""
                     Try
                         For intCurChar As Integer = 0 To Len(PortNMListTemp(intEachPort)) - 1
-                            AvailableCOM = PortNMListTemp(intEachPort).Substring(intCurChar, 1)
-                            AllValidChars = False
-                            If Asc(AvailableCOM) >= 48 And Asc(AvailableCOM) <= 57 Then AllValidChars = True 'Value in range 0-9 
-                            If Asc(AvailableCOM) = 67 Then AllValidChars = True 'C
-                            If Asc(AvailableCOM) = 79 Then AllValidChars = True 'O
-                            If Asc(AvailableCOM) = 77 Then AllValidChars = True 'M
-                            If AllValidChars Then
-                                ValidCOM += AvailableCOM
+                            strCurChar = PortNMListTemp(intEachPort).Substring(intCurChar, 1)
+                            blnValidChar = False
+                            If Asc(strCurChar) >= 48 And Asc(strCurChar) <= 57 Then blnValidChar = True 'Value in range 0-9 
+                            If Asc(strCurChar) = 67 Then blnValidChar = True 'C
+                            If Asc(strCurChar) = 79 Then blnValidChar = True 'O
+                            If Asc(strCurChar) = 77 Then blnValidChar = True 'M
+                            If blnValidChar Then
+                                ValidCOM += strCurChar
                             End If
                         Next
                     Catch ex As Exception
                         Dim strErrorMessage As String = ex.Message & ControlChars.CrLf & ControlChars.CrLf
                         strErrorMessage += "Port List:" & ControlChars.CrLf
 
-                        Dim responsibleItem As String
-                        For Each responsibleItem In PortNMList
-                            strErrorMessage += """" & responsibleItem & """" & ControlChars.CrLf
+                        Dim strPortName As String
+                        For Each strPortName In PortNMList
+                            strErrorMessage += """" & strPortName & """" & ControlChars.CrLf
                         Next
                         If MyMsgBox(strErrorMessage, vbInformation) = vbOK Then
                             End
@@ -143,15 +143,15 @@ Module SerialPort
 
                     mnuItem = New ToolStripMenuItem(PortNMListTemp(intEachPort))
                     mnuItem.Name = PortNMListTemp(intEachPort)
-                    Port.DropDownItems.Insert(intEachPort, mnuItem)
+                    mnuSetup.DropDownItems.Insert(intEachPort, mnuItem)
                     .PortName = PortNMListTemp(intEachPort)
                     Try
                         .Open()
                         .Close()
                         AddHandler mnuItem.Click, AddressOf spMnuCOM_Click
                     Catch ex As Exception
-                        Port.DropDownItems(intEachPort).ForeColor = Color.Gray
-                        Port.DropDownItems(intEachPort).ToolTipText = "ERROR - " & ex.Message.ToString
+                        mnuSetup.DropDownItems(intEachPort).ForeColor = Color.Gray
+                        mnuSetup.DropDownItems(intEachPort).ToolTipText = "ERROR - " & ex.Message
                     End Try
                 Next
             End With
@@ -164,9 +164,9 @@ Module SerialPort
 
         For Each itmMnu In PortParent.DropDownItems
             If TypeOf itmMnu Is ToolStripMenuItem Then
-                Dim ItemString As ToolStripMenuItem = itmMnu
-                If Mid(ItemString.Text, 1, 3) <> "COM" Then Exit For
-                ItemString.Checked = False
+                Dim mnuItem As ToolStripMenuItem = itmMnu
+                If Mid(mnuItem.Text, 1, 3) <> "COM" Then Exit For
+                mnuItem.Checked = False
             End If
         Next
 
@@ -193,9 +193,9 @@ Module SerialPort
     End Sub
 
     Public Sub spRemoveCOMMenus(ByVal objMenu As Object)
-        Dim Port As ToolStripMenuItem = DirectCast(objMenu, ToolStripMenuItem)
-        While Port.DropDownItems.Count > 8
-            Port.DropDownItems.RemoveAt(0)
+        Dim mnuSetup As ToolStripMenuItem = DirectCast(objMenu, ToolStripMenuItem)
+        While mnuSetup.DropDownItems.Count > 8
+            mnuSetup.DropDownItems.RemoveAt(0)
         End While
     End Sub
 
