@@ -176,7 +176,7 @@ Module modFleckMAC_messages
             Case MacConfigTLVs.CONFIG_RX_MODE
 
                 If UBound(payloadIn) = 2 Then
-                    If payloadIn(2) = 3 Or payloadIn(2) = 2 Then
+                    If payloadIn(2) = RXMODE_t.LONG_CYCLE Or payloadIn(2) = RXMODE_t.CYCLING Then
                         winAdvancedPanel.chkReceiverPowerCycling.Checked = True
                     Else
                         winAdvancedPanel.chkReceiverPowerCycling.Checked = False
@@ -219,8 +219,8 @@ Module modFleckMAC_messages
             'We just add the sign later.
             If timeZoneHours < 0 Then timeZoneHours = -timeZoneHours
 
-            timeZoneString = timeZoneHours.ToString().PadLeft(2, CChar("0")) & _
-                ":" & timeZoneMinutes.ToString().PadLeft(2, CChar("0"))
+            timeZoneString = timeZoneHours.ToString().PadLeft(2, "0"c) & _
+                ":" & timeZoneMinutes.ToString().PadLeft(2, "0"c)
 
             If resultsTimeZone < 0 Then
                 timeZoneString = " -" & timeZoneString
@@ -343,8 +343,8 @@ Module modFleckMAC_messages
 
             Case DL_CONFIG.RDL_CONFIG_PROPERITES 'not in pdf
 
-                Dim NumParam As UInt32 = CUInt(payloadIn(2))
-                Dim OverwriteOldestData As UInt32 = CUInt(payloadIn(3))
+                Dim NumParam As UInt32 = payloadIn(2)
+                Dim OverwriteOldestData As UInt32 = payloadIn(3)
 
                 winAdvancedPanel.txtProps.Text = CStr(NumParam)
                 winAdvancedPanel.chkOverwriteOldestData.Checked = OverwriteOldestData > 0
@@ -359,14 +359,14 @@ Module modFleckMAC_messages
                 winAdvancedPanel.lblDataLoggerConfigNakMsg.Visible = False
 
             Case DL_CONFIG.RDL_CONFIG_PARAMETER_MODBUS
-                Dim address As UInt32
-                Dim dataType As UInt32
-                Dim reg As UInt32
+                Dim row_index As UInt32
+                Dim sensor_address As UInt32
+                Dim baud As UInt32
                 Dim Parity As MODBUS_PARITY_DATATYPE
-                Dim [Stop] As UInt32
-                Dim gain As UInt32 'set to one if we should get the factory gain.
-                Dim P1 As UInt32
-                Dim P2 As UInt32
+                Dim data_type As UInt32
+                Dim function_code As UInt32
+                Dim register_address As UInt32
+                Dim register_count As UInt32
                 Dim name As String = ""
 
                 Dim parameter_number As UInt32 = payloadIn(2)
@@ -382,13 +382,13 @@ Module modFleckMAC_messages
 
                         If UBound(payloadIn) < 12 Then Exit Select
 
-                        address = payloadIn(3)
-                        reg = (CUInt(payloadIn(4)) << 8) Or payloadIn(5)
-                        dataType = payloadIn(6)
-                        gain = payloadIn(7)
-                        P1 = (CUInt(payloadIn(8)) << 8) Or (payloadIn(9))
-                        P2 = (CUInt(payloadIn(10)) << 8) Or (payloadIn(11))
-                        [Stop] = payloadIn(12)
+                        row_index = payloadIn(3)
+                        baud = (CUInt(payloadIn(4)) << 8) Or payloadIn(5)
+                        sensor_address = payloadIn(6)
+                        function_code = payloadIn(7)
+                        register_address = (CUInt(payloadIn(8)) << 8) Or (payloadIn(9))
+                        register_count = (CUInt(payloadIn(10)) << 8) Or (payloadIn(11))
+                        data_type = payloadIn(12)
 
                         'Get Parity/Baud etc if they are included.
                         If UBound(payloadIn) >= 13 Then
@@ -410,7 +410,7 @@ Module modFleckMAC_messages
                             Try
 
                                 'Read in Name Byte by Byte.
-                                For i As Integer = 0 To payloadIn(14) - CInt(1)
+                                For i As Integer = 0 To payloadIn(14) - 1
                                     If payloadIn(15 + i) = 0 Then Exit For
                                     name &= Chr(payloadIn(15 + i))
                                 Next
@@ -422,31 +422,31 @@ Module modFleckMAC_messages
                             End Try
                         End If
 
-                        ModbusGrid_AddRow_ByIndex(address, reg, Parity, CUInt(dataType), CUInt(gain), P1, P2, [Stop], name)
+                        ModbusGrid_AddRow_ByIndex(row_index, baud, Parity, sensor_address, function_code, register_address, register_count, data_type, name)
 
                         Exit Select
                     Case DL_CONFIG.MODBUS_1_CONFIG_GET_RETURN
 
 
-                        Dim address_bits As String
-                        Dim command_bits As String = ""
-                        Dim number_of_bits As UInt32
-                        Dim STOP_bit_byte As Byte
+                        Dim sdi12_address As String
+                        Dim command As String = ""
+                        Dim command_length As UInt32
+                        Dim data_mask As Byte
                         Dim i As Integer
 
                         name = ""
                         If UBound(payloadIn) < 7 Then Exit Select
                         If UBound(payloadIn) < 8 + CInt(payloadIn(7)) Then Exit Select
-                        address = payloadIn(3)
-                        reg = (CUInt(payloadIn(4)) << 8) Or payloadIn(5)
-                        address_bits = Chr(payloadIn(6))
-                        number_of_bits = payloadIn(7)
+                        row_index = payloadIn(3)
+                        baud = (CUInt(payloadIn(4)) << 8) Or payloadIn(5)
+                        sdi12_address = Chr(payloadIn(6))
+                        command_length = payloadIn(7)
 
-                        For i = 0 To CInt(number_of_bits) - CInt(1)
-                            command_bits &= Chr(payloadIn(8 + i))
+                        For i = 0 To CInt(command_length) - 1
+                            command &= Chr(payloadIn(8 + i))
                         Next
 
-                        STOP_bit_byte = payloadIn(8 + i)
+                        data_mask = payloadIn(8 + i)
 
                         'Get name (if included).
                         If UBound(payloadIn) > (8 + i) Then
@@ -463,7 +463,7 @@ Module modFleckMAC_messages
                             Try
 
                                 'Read in Name Byte by Byte.
-                                For j As Integer = 0 To payloadIn(9 + i) - CInt(1)
+                                For j As Integer = 0 To payloadIn(9 + i) - 1
                                     If payloadIn(10 + i + j) = 0 Then Exit For
                                     name &= Chr(payloadIn(10 + i + j))
                                 Next
@@ -474,7 +474,7 @@ Module modFleckMAC_messages
 
                             End Try
                         End If
-                        SDI12Grid_AddRow_ByIndex(address, reg, address_bits, command_bits, STOP_bit_byte, name)
+                        SDI12Grid_AddRow_ByIndex(row_index, baud, sdi12_address, command, data_mask, name)
 
                 End Select
 
@@ -500,12 +500,12 @@ Module modFleckMAC_messages
                 Dim BusModeString As String = "Unknown"
 
                 If UBound(payloadIn) = 2 Then
-                    COMM_BUS_MODE = CUInt(payloadIn(2))
+                    COMM_BUS_MODE = payloadIn(2)
 
                     Select Case COMM_BUS_MODE
-                        Case 0
+                        Case LOGGER_BUS_MODE.LOGGER_BUS_MODE_MODBUS
                             BusModeString = "Modbus"
-                        Case 1
+                        Case LOGGER_BUS_MODE.LOGGER_BUS_MODE_SDI12
                             BusModeString = "SDI-12"
                     End Select
                 End If
@@ -531,7 +531,7 @@ Module modFleckMAC_messages
 
             Case DL_CONFIG.LOGGER_SEND_DATA_ON_SAMPLE_PDL
 
-                If payloadIn(2) = 0 Then
+                If payloadIn(2) = LOGGER_BUS_MODE.LOGGER_BUS_MODE_MODBUS Then
                     LastATResponse = CStr(payloadIn(3))
                     winAdvancedPanel.lblModbusParameters.Text = CStr(payloadIn(3))   'Need to revert if SDI-12 comes in.
                 Else
@@ -777,7 +777,7 @@ Module modFleckMAC_messages
         Dim value As UInt32
 
         'If passed an incorrect length.
-        If (bytes < 1) Or (bytes > CInt(4)) Then
+        If (bytes < 1) Or (bytes > 4) Then
             Return 0
         End If
 
@@ -817,11 +817,11 @@ Module modFleckMAC_messages
         If UBound(payload) < 2 Then Exit Sub
 
         'Message coming with 33, 20 is PDL - UUID so we escape that comment and continue with the bytes needed for the dataslave.
-        If (payload(0) = &H21) And (payload(1) = &H14) Then
+        If (payload(0) = FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_LOGGER) And (payload(1) = FLECK_MAC_SUBTYPE_LOGGER.LOGGER_GET_UNIT_CONFIG) Then
 
-            Dim temp_payload(UBound(payload) - CInt(2)) As Byte
+            Dim temp_payload(UBound(payload) - 2) As Byte
 
-            Array.Copy(payload, CInt(2), temp_payload, CInt(0), UBound(temp_payload) + 1)
+            Array.Copy(payload, 2, temp_payload, 0, UBound(temp_payload) + 1)
 
             payload = temp_payload
 
@@ -833,55 +833,55 @@ Module modFleckMAC_messages
         Try
             output.Append("DataSlave Config for address:" & vbTab & origin_address_string & vbCrLf & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(0), CInt(2))
+            unitInfo = payload_extract_value(payload, 0, 2)
             UnitTypeValue = GetUnitTypeDescription(unitInfo)
-            output.Append("Unit Type:" & vbTab & vbTab & UnitTypeValue & " (0x" & Hex(unitInfo).PadLeft(2, CChar("0")) & ")" & vbCrLf)
+            output.Append("Unit Type:" & vbTab & vbTab & UnitTypeValue & " (0x" & Hex(unitInfo).PadLeft(2, "0"c) & ")" & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(2), CInt(4))
+            unitInfo = payload_extract_value(payload, 2, 4)
             SoftwareNumberValue = modGlobalRoutines.PartNumber_CodeToStr(unitInfo)
             output.Append("Software ID:" & vbTab & vbTab & SoftwareNumberValue & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(6), CInt(3))
+            unitInfo = payload_extract_value(payload, 6, 3)
             SoftwareVersionValue = modGlobalRoutines.SoftwareVersion_CodeToStr(unitInfo)
             output.Append("Software Version:" & vbTab & SoftwareVersionValue & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(9), CInt(4))
+            unitInfo = payload_extract_value(payload, 9, 4)
             Dim RadioFrequencyValue As UInt32 = unitInfo
             output.Append("Frequency:" & vbTab & vbTab & unitInfo.ToString() & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(13), CInt(2))
-            output.Append("Sync Word:" & vbTab & vbTab & "0x" & Hex(unitInfo).PadLeft(4, CChar("0")) & vbCrLf)
+            unitInfo = payload_extract_value(payload, 13, 2)
+            output.Append("Sync Word:" & vbTab & vbTab & "0x" & Hex(unitInfo).PadLeft(4, "0"c) & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(15), CInt(1))
-            Dim BatteryVoltageValue As Double = CDbl(unitInfo And &H3F) * CDbl(100)
+            unitInfo = payload_extract_value(payload, 15, 1)
+            Dim BatteryVoltageValue As Double = CDbl(unitInfo And &H3F) * 100
             Dim PowerConsumptionIndexValue As UInt32 = modGlobalRoutines.Power_Index_To_mW((unitInfo And &HC0) >> 6)
-            output.Append("Battery:" & vbTab & vbTab & (BatteryVoltageValue / CDbl(1000)).ToString() & "V" & vbCrLf)
+            output.Append("Battery:" & vbTab & vbTab & (BatteryVoltageValue / 1000).ToString() & "V" & vbCrLf)
             output.Append("Power:" & vbTab & vbTab & vbTab & PowerConsumptionIndexValue.ToString() & "mW" & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(16), CInt(1))
-            Dim Internal_Temperature As Double = (CDbl(unitInfo) - CDbl(50)) * (CDbl(1) / CDbl(2))
+            unitInfo = payload_extract_value(payload, 16, 1)
+            Dim Internal_Temperature As Double = (CDbl(unitInfo) - 50) / 2
             output.Append("Internal Temperature:" & vbTab & Internal_Temperature.ToString() & "C" & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(17), CInt(1))
+            unitInfo = payload_extract_value(payload, 17, 1)
             Dim ExternalSupplyValue As Double = CDbl(unitInfo) * 100
-            output.Append("External Supply:" & vbTab & (ExternalSupplyValue / CDbl(1000)).ToString() & "V" & vbCrLf)
+            output.Append("External Supply:" & vbTab & (ExternalSupplyValue / 1000).ToString() & "V" & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(18), CInt(4))
+            unitInfo = payload_extract_value(payload, 18, 4)
             Dim date_time_before_sleep_value As UInt32 = unitInfo
             output.Append("DateTime:" & vbTab & vbTab & CStr(unitInfo) & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(22), CInt(4))
+            unitInfo = payload_extract_value(payload, 22, 4)
             Dim TimeZoneValue As Integer = CInt(unitInfo)
             output.Append("Time Zone Offset:" & vbTab & TimeZoneValue.ToString() & "h" & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(26), CInt(1))
+            unitInfo = payload_extract_value(payload, 26, 1)
             Dim BusModeValue As String = "Modbus RTU"
-            If unitInfo = 1 Then
+            If unitInfo = LOGGER_BUS_MODE.LOGGER_BUS_MODE_SDI12 Then
                 BusModeValue = "SDI12"
             End If
             output.Append("Bus Mode:" & vbTab & vbTab & BusModeValue & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(27), CInt(1))
+            unitInfo = payload_extract_value(payload, 27, 1)
             Dim PulseCountOptionValue As UInt32 = unitInfo
             Dim PulseCountOptionString As String = "Unknown"
             Select Case PulseCountOptionValue
@@ -894,40 +894,40 @@ Module modFleckMAC_messages
             End Select
             output.Append("Pulse Count Mode:" & vbTab & PulseCountOptionString & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(28), CInt(4))
+            unitInfo = payload_extract_value(payload, 28, 4)
             Dim PulseCountValue As UInt32 = unitInfo
             output.Append("Pulse Count:" & vbTab & vbTab & CStr(unitInfo) & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(32), CInt(4))
+            unitInfo = payload_extract_value(payload, 32, 4)
             Dim rriValue As UInt32 = unitInfo
             output.Append("Sample Interval:" & vbTab & CStr(unitInfo) & "s" & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(36), CInt(4))
+            unitInfo = payload_extract_value(payload, 36, 4)
             Dim idle_time_while_sampling_value As UInt32 = unitInfo
             output.Append("Supply Idle Time:" & vbTab & CStr(unitInfo) & "ms" & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(40), CInt(1))
+            unitInfo = payload_extract_value(payload, 40, 1)
             Dim SendDataOnSampleModeValue As UInt32 = unitInfo
             output.Append("Send Data on Sample Mode:" & vbTab & CStr(unitInfo) & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(41), CInt(4))
+            unitInfo = payload_extract_value(payload, 41, 4)
             Dim dataloggerSizeValue As UInt32 = unitInfo
             output.Append("Datalogger Records:" & vbTab & CStr(unitInfo) & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(45), CInt(1))
+            unitInfo = payload_extract_value(payload, 45, 1)
             Dim ParametersPerRecValue As UInt32 = unitInfo
             output.Append("Datalogger Parameters Per Record:" & vbTab & CStr(unitInfo) & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(46), CInt(1))
+            unitInfo = payload_extract_value(payload, 46, 1)
             Dim OverwriteOldestDataValue As UInt32 = unitInfo
             output.Append("Datalogger Overwrite Oldest Record:" & vbTab & CStr(unitInfo) & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(47), CInt(1))
+            unitInfo = payload_extract_value(payload, 47, 1)
             Dim ReceiverModeValue As UInt32 = unitInfo
             Dim ReceiverModeString As String = modGlobalRoutines.RxModeToStr(unitInfo)
             output.Append("Receiver Mode:" & vbTab & vbTab & ReceiverModeString & vbCrLf)
 
-            unitInfo = payload_extract_value(payload, CInt(48), CInt(1))
+            unitInfo = payload_extract_value(payload, 48, 1)
             Dim UnitNameLengthValue As UInt32 = unitInfo
             Dim UnitNameValue As String = ""
             For i = 49 To 49 + UnitNameLengthValue - 1
@@ -937,18 +937,18 @@ Module modFleckMAC_messages
 
             'HarwareID is uint32 - little endian a default of value is 0xFFFFFFFF if not set.
             If UBound(payload) >= (49 + UnitNameLengthValue) + (4) - 1 Then
-                unitInfo = payload_extract_value(payload, CInt(49 + UnitNameLengthValue), CInt(4))
-                output.Append("Hardware ID:" & vbTab & vbTab & "0x" & Hex(unitInfo).PadLeft(8, CChar("0")) & vbCrLf)
+                unitInfo = payload_extract_value(payload, CInt(49 + UnitNameLengthValue), 4)
+                output.Append("Hardware ID:" & vbTab & vbTab & "0x" & Hex(unitInfo).PadLeft(8, "0"c) & vbCrLf)
             End If
 
             Dim SerialNumberValue As UInt32 = 0
             If UBound(payload) >= (53 + UnitNameLengthValue) - 1 Then
-                unitInfo = payload_extract_value(payload, CInt(53 + UnitNameLengthValue), CInt(4))
+                unitInfo = payload_extract_value(payload, CInt(53 + UnitNameLengthValue), 4)
                 SerialNumberValue = unitInfo
-                output.Append("Hardware Serial:" & vbTab & "0x" & Hex(unitInfo).PadLeft(8, CChar("0")) & vbCrLf)
+                output.Append("Hardware Serial:" & vbTab & "0x" & Hex(unitInfo).PadLeft(8, "0"c) & vbCrLf)
             End If
 
-            unitInfo = payload_extract_value(payload, CInt(57 + UnitNameLengthValue), CInt(1))
+            unitInfo = payload_extract_value(payload, CInt(57 + UnitNameLengthValue), 1)
             Dim SamplingSyncValue As UInt32 = unitInfo
             output.Append("Sampling Sync:" & vbTab & vbTab & CStr(unitInfo) & vbCrLf)
 
@@ -973,8 +973,8 @@ Module modFleckMAC_messages
                     .txtProps.Text = CStr(ParametersPerRecValue)
                     .chkOverwriteOldestData.Checked = OverwriteOldestDataValue > 0
                     .chkReceiverPowerCycling.Checked = ReceiverModeValue > 0
-                    .txtUnitName.Text = CStr(UnitNameValue)
-                    .txtUnitName2.Text = CStr(UnitNameValue)
+                    .txtUnitName.Text = UnitNameValue
+                    .txtUnitName2.Text = UnitNameValue
                     .panelPulseCount.Visible = True
                     .cmbPulseCountMode.SelectedIndex = CInt(PulseCountOptionValue)
                     .txtPulseCountPulses.Text = CStr(PulseCountValue)
@@ -995,7 +995,7 @@ Module modFleckMAC_messages
                         End If
                     Else
                         .lblSerialNumber.Visible = True
-                        .lblSerialNumber.Text = CStr(SerialNumberValue).PadLeft("6", CChar("0"))
+                        .lblSerialNumber.Text = CStr(SerialNumberValue).PadLeft(6, "0"c)
                     End If
                     .lblSerialNumberLabel.Visible = .lblSerialNumber.Visible
                     .chkHourSynchronised.Checked = CBool(SamplingSyncValue)
@@ -1013,7 +1013,7 @@ Module modFleckMAC_messages
     Private Sub Received_Logger_Pulse_Count_Config(payload() As Byte)
 
         If UBound(payload) >= 7 Then
-            If (payload(0) <> &H21) Or (payload(1) <> &H12) Then Exit Sub
+            If (payload(0) <> FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_LOGGER) Or (payload(1) <> FLECK_MAC_SUBTYPE_LOGGER.LOGGER_GET_PULSE_COUNT_CONFIG) Then Exit Sub
 
             Dim PulseCountOption As UInt32 = payload_extract_value(payload, 2, 1)
             Dim PulseCount As UInt32 = payload_extract_value(payload, 3, 4)
@@ -1049,8 +1049,8 @@ Module modFleckMAC_messages
         'We just add the sign later.
         If timeZoneHours < 0 Then timeZoneHours = -timeZoneHours
 
-        timeZoneString = timeZoneHours.ToString().PadLeft(2, CChar("0")) & _
-            ":" & timeZoneMinutes.ToString().PadLeft(2, CChar("0"))
+        timeZoneString = timeZoneHours.ToString().PadLeft(2, "0"c) & _
+            ":" & timeZoneMinutes.ToString().PadLeft(2, "0"c)
 
         If time_zone_offset_seconds < 0 Then
             timeZoneString = " -" & timeZoneString
