@@ -165,13 +165,12 @@ Module modSDI12ConfigTree
     ''' with "D" and whose mask cell is non-empty contribute the bit count of their mask.
     ''' </summary>
     Public Function SDI12_CountParameters() As Integer
-        Dim winForm As winAdvancedPanel = winAdvancedPanel
         Dim sCommand As String
         Dim sDataMask As String
 
         Dim ParameterCount As Integer = 0
 
-        With winForm
+        With winAdvancedPanel
             For i As Integer = 0 To .dataGridView_SDI12.Rows.Count - 1
                 sCommand = ""
                 sDataMask = ""
@@ -204,12 +203,9 @@ Module modSDI12ConfigTree
     ''' returns False without setting any text.
     ''' </summary>
     Public Function DataGridView_SDI12_Validate(Optional ByRef ErrorText As String = "") As Boolean
-        Dim winForm As winAdvancedPanel
-        winForm = winAdvancedPanel
-
         Dim nRows As Integer = 0
 
-        With winForm
+        With winAdvancedPanel
             If .dataGridView_SDI12.Rows.Count = 0 Then
                 Return False
             Else
@@ -279,10 +275,10 @@ Module modSDI12ConfigTree
     Public Function ConvertSDI12DataViewRowToInstruction(RowIndex As Integer) As Byte()
         'Convert information in grid row to data suitable for transmitting to Dr Alfalfa over serial port
 
-        Dim Instruction() As Byte = {33, 8, 1, 0, 4, 176, &H30, 5, &H30, &H31, &H32, &H33, &H34, &H35, 3}
+        Dim Instruction() As Byte = {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_LOGGER, FLECK_MAC_SUBTYPE_LOGGER.LOGGER_SET_BUS_CONFIG, 1, 0, 4, 176, &H30, 5, &H30, &H31, &H32, &H33, &H34, &H35, 3}
         ' Counts how many of the six required fields (mode, index, baud, address, command, mask)
         ' were written. It is checked before returning.
-        Dim nBytesChecksum As Integer = 0
+        Dim nFieldsWritten As Integer = 0
 
         Dim idx As Integer 'Running character counter
 
@@ -312,23 +308,23 @@ Module modSDI12ConfigTree
             Return {}
         End Try
 
-        Instruction(2) = 1 'Mode
-        nBytesChecksum = nBytesChecksum + 1
+        Instruction(2) = LOGGER_BUS_MODE.LOGGER_BUS_MODE_SDI12 'Mode
+        nFieldsWritten = nFieldsWritten + 1
         Instruction(3) = CByte(RowIndex) 'Index
-        nBytesChecksum = nBytesChecksum + 1
+        nFieldsWritten = nFieldsWritten + 1
 
         'Baud
         Dim vBaud As Integer = convert_number(sBaud)
         ' The baud is split into big-endian bytes. For example, 9600 gives 9600 >> 8 = 37 and 9600
         ' And 255 = 128. An invalid baud leaves the template bytes and the field count short.
         If IS_VALID_SDI12_BAUD(CUInt(vBaud)) Then
-            Instruction(4) = CByte((vBaud >> 8)) : Instruction(5) = CByte((vBaud And 255)) : nBytesChecksum = nBytesChecksum + 1
+            Instruction(4) = CByte((vBaud >> 8)) : Instruction(5) = CByte((vBaud And 255)) : nFieldsWritten = nFieldsWritten + 1
         End If
 
         'Sensor Address
         ' An empty address gives -1, which leaves the field count short.
         Dim vSensorAddress As Integer = If(Len(sSensorAddress) > 0, Asc(sSensorAddress), -1)
-        If vSensorAddress >= 0 Then Instruction(6) = CByte(vSensorAddress) : nBytesChecksum = nBytesChecksum + 1
+        If vSensorAddress >= 0 Then Instruction(6) = CByte(vSensorAddress) : nFieldsWritten = nFieldsWritten + 1
 
         'Command string
         Dim vCommands As String = sCommand
@@ -346,7 +342,7 @@ Module modSDI12ConfigTree
             Next i
             ' After the loop, idx points one past the last command character, where the mask byte
             ' goes. For example, "M1" fills bytes 8 and 9, so the mask lands at 10.
-            idx = idx + 1 : nBytesChecksum = nBytesChecksum + 1
+            idx = idx + 1 : nFieldsWritten = nFieldsWritten + 1
             Console.WriteLine("Command: '" & vCommands & "' (" & nLen & ")")
         End If
 
@@ -354,7 +350,7 @@ Module modSDI12ConfigTree
         Dim vDataMask As Integer = ConvertDataMaskToInteger(sDataMask)
         ' Only the low 8 bits of the mask are sent.
         If vDataMask >= 0 Then
-            Instruction(idx) = CByte((vDataMask And 255)) : nBytesChecksum = nBytesChecksum + 1
+            Instruction(idx) = CByte((vDataMask And 255)) : nFieldsWritten = nFieldsWritten + 1
         End If
 
         ' The label is appended only when the version text in txtSoftwareVersion is at least
@@ -372,8 +368,8 @@ Module modSDI12ConfigTree
 
         ' Any missing field gives an empty array, so callers can treat an empty result as "do not
         ' send".
-        If nBytesChecksum = 6 Then 'Sanity check: All 6 values are required before it is ok to send to Alfalfa
-            Console.WriteLine(CObj(Instruction))
+        If nFieldsWritten = 6 Then 'Sanity check: All 6 values are required before it is ok to send to Alfalfa
+            Console.WriteLine(Instruction)
             Return Instruction
         Else
             Return {}

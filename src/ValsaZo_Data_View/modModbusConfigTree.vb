@@ -195,33 +195,30 @@ Module modModbusConfigTree
             Case MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_CUSTOM_TIME_DELAY
                 Description = "Time Delay"
             Case Else
-                Description = "0x" & Hex(FunctionCode).PadLeft(2, CChar("0"))
+                Description = "0x" & Hex(FunctionCode).PadLeft(2, "0"c)
         End Select
         Return Description
     End Function
     ''' <summary>
     ''' Reverse of get_function_code_description, using exact, case-sensitive string matches. Any
-    ''' other text returns 0, which the packer treats as a missing function code. &amp;H10 is
-    ''' decimal 16, Modbus's write multiple registers, matching
-    ''' MODBUS_FUNCTION_CODE_WRITE_MULTIPLE_HOLDING_REGISTERS, and &amp;HFE is 254, the time-delay
-    ''' code.
+    ''' other text returns 0, which the packer treats as a missing function code.
     ''' </summary>
     Private Function get_function_code(ByVal str As String) As Byte
         get_function_code = 0
         If (str = "Read Coils") Then
-            get_function_code = &H1
+            get_function_code = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_READ_COILS
         ElseIf (str = "Read Descrete Inputs") Then
-            get_function_code = &H2
+            get_function_code = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_READ_DISCRETE_INTPUTS
         ElseIf (str = "Read Holding Registers") Then
-            get_function_code = &H3
+            get_function_code = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_READ_MULTIPLE_HOLDING_REGISTERS
         ElseIf (str = "Read Input Register") Then
-            get_function_code = &H4
+            get_function_code = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_READ_INPUT_REGISTER
         ElseIf (str = "Write Holding Register") Then
-            get_function_code = &H6
+            get_function_code = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_WRITE_SINGLE_HOLDING_REGISTER
         ElseIf (str = "Write Holding Registers") Then
-            get_function_code = &H10
+            get_function_code = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_WRITE_MULTIPLE_HOLDING_REGISTERS
         ElseIf (str = "Time Delay") Then
-            get_function_code = &HFE
+            get_function_code = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_CUSTOM_TIME_DELAY
         End If
     End Function
     ''' <summary>
@@ -257,7 +254,7 @@ Module modModbusConfigTree
             Case MODBUS_RESPONSE_DATATYPE.RESPONSE_UINT32_DIV10
                 Description = "UINT32 DIV10"
             Case Else
-                Description = "0x" & Hex(DataType).PadLeft(2, CChar("0"))
+                Description = "0x" & Hex(DataType).PadLeft(2, "0"c)
         End Select
         Return Description
     End Function
@@ -271,19 +268,18 @@ Module modModbusConfigTree
     End Function
     ''' <summary>
     ''' Packs one grid row into a command byte array, or returns an empty array when the row index
-    ''' does not fit or a field fails to parse. ByteIndex counts fields written rather than pointing
-    ''' into the array. It needs eight successes: two for the row index, then one each for function
-    ''' code, baud or delay, sensor address, register address, register count and data type. Reading
-    ''' .Value.ToString on an empty cell throws here, so callers should run
-    ''' DataGridView_Modbus_Validate first.
+    ''' does not fit or a field fails to parse. FieldsWritten counts the fields written. It needs
+    ''' eight successes: two for the row index, then one each for function code, baud or delay,
+    ''' sensor address, register address, register count and data type. Reading .Value.ToString on
+    ''' an empty cell throws here, so callers should run DataGridView_Modbus_Validate first.
     ''' </summary>
     Public Function ConvertModbusDataViewRowToInstruction(ByVal RowIndex As Integer) As Byte()
-        Dim ByteIndex As Integer = 0
+        Dim FieldsWritten As Integer = 0
         Console.WriteLine("Add Modbus Table Config...")
         ' Starting bytes that each field below overwrites in place. Bytes 0 and 1 are never
         ' written, so they always go out as given here, and byte 13 stays as given unless the
         ' firmware branch writes parity.
-        Dim payload() As Byte = {&H21, 8, 0, 0, &H25, &H80, 0, 3, 0, 2, 0, 2, 5, 0}
+        Dim payload() As Byte = {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_LOGGER, FLECK_MAC_SUBTYPE_LOGGER.LOGGER_SET_BUS_CONFIG, 0, 0, &H25, &H80, 0, 3, 0, 2, 0, 2, 5, 0}
         Dim BaudStr As String = winAdvancedPanel.dataGridView_Modbus.Item(winAdvancedPanel.colModbusBaud.Index, RowIndex).Value.ToString
         Dim SensorAddressStr As String = winAdvancedPanel.dataGridView_Modbus.Item(winAdvancedPanel.colModbusSensorAddress.Index, RowIndex).Value.ToString
         Dim FunctionCodeStr As String = winAdvancedPanel.dataGridView_Modbus.Item(winAdvancedPanel.colModbusFunctionCode.Index, RowIndex).Value.ToString
@@ -299,34 +295,34 @@ Module modModbusConfigTree
         If (RowIndex > 255) Then
             Return {}
         Else
-            payload(0 + 2) = 0
-            ByteIndex += 1
-            payload(0 + 3) = CByte(RowIndex)
-            ByteIndex += 1
+            payload(2) = 0
+            FieldsWritten += 1
+            payload(3) = CByte(RowIndex)
+            FieldsWritten += 1
 
             Dim FunctionCode As Byte = get_function_code(FunctionCodeStr)
             ' A code of 0 means the text was not recognised. The byte is then left at its default
-            ' and ByteIndex falls short, so the row returns empty.
+            ' and FieldsWritten falls short, so the row returns empty.
             If FunctionCode > 0 Then
-                payload(0 + 7) = FunctionCode
-                ByteIndex += 1
+                payload(7) = FunctionCode
+                FieldsWritten += 1
             End If
 
             ' Time-delay rows send zero baud, since the validator also skips the baud check for
             ' them.
             If (FunctionCode = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_CUSTOM_TIME_DELAY) Then
-                payload(0 + 4) = &H0
-                payload(0 + 5) = &H0
-                ByteIndex += 1
+                payload(4) = &H0
+                payload(5) = &H0
+                FieldsWritten += 1
             Else
                 Dim Baud As Integer = convert_number(BaudStr)
                 ' Baud is packed high byte first into bytes 4 and 5. For example, 9600 is 0x2580,
                 ' giving 0x25 then 0x80. A baud rejected by IS_VALID_MODBUS_BAUD leaves the count
                 ' short, so the row returns empty.
                 If IS_VALID_MODBUS_BAUD(CUInt(Baud)) Then
-                    payload(0 + 4) = CByte(Baud >> 8)
-                    payload(0 + 5) = CByte(Baud And &HFF)
-                    ByteIndex += 1
+                    payload(4) = CByte(Baud >> 8)
+                    payload(5) = CByte(Baud And &HFF)
+                    FieldsWritten += 1
                 End If
             End If
 
@@ -334,8 +330,8 @@ Module modModbusConfigTree
             ' convert_number signals a parse failure with a negative result (the validator tests
             ' for -1). Only the low byte of the sensor address is sent, in byte 6.
             If SensorAddress >= 0 Then
-                payload(0 + 6) = CByte(SensorAddress And &HFF)
-                ByteIndex += 1
+                payload(6) = CByte(SensorAddress And &HFF)
+                FieldsWritten += 1
             End If
 
             Dim RegisterAddress As Integer = convert_number(RegisterAddressStr)
@@ -343,43 +339,43 @@ Module modModbusConfigTree
                 ' The register address goes high byte first into bytes 8 and 9. For example,
                 ' 0x0100 gives 0x01 then 0x00. For time-delay rows this is the delay value in ms
                 ' from the grid.
-                payload(0 + 8) = CByte(RegisterAddress >> 8)
-                payload(0 + 9) = CByte(RegisterAddress And &HFF)
-                ByteIndex += 1
+                payload(8) = CByte(RegisterAddress >> 8)
+                payload(9) = CByte(RegisterAddress And &HFF)
+                FieldsWritten += 1
             End If
 
             ' Time-delay rows send a zero register count in bytes 10 and 11. Other rows send the
             ' grid count high byte first.
             If (FunctionCode = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_CUSTOM_TIME_DELAY) Then
-                payload(0 + 10) = &H0
-                payload(0 + 11) = &H0
-                ByteIndex += 1
+                payload(10) = &H0
+                payload(11) = &H0
+                FieldsWritten += 1
             Else
                 Dim RegisterCount As Integer = convert_number(RegisterCountStr)
                 If RegisterCount >= 0 Then
-                    payload(0 + 10) = CByte(RegisterCount >> 8)
-                    payload(0 + 11) = CByte(RegisterCount And &HFF)
-                    ByteIndex += 1
+                    payload(10) = CByte(RegisterCount >> 8)
+                    payload(11) = CByte(RegisterCount And &HFF)
+                    FieldsWritten += 1
                 End If
             End If
 
 
             ' The data type is always counted, with no check. This makes it the eighth success
             ' when every other field parsed.
-            Dim DataType As Byte = CByte(winModbusAdd.get_data_type(DataTypeStr))
-            payload(0 + 12) = DataType
-            ByteIndex += 1
+            Dim DataType As Byte = winModbusAdd.get_data_type(DataTypeStr)
+            payload(12) = DataType
+            FieldsWritten += 1
 
             ' For a single-register write, bytes 10 and 11 are replaced with the value parsed from
-            ' CustomDelayStr, overwriting the register count written above. ByteIndex is not
+            ' CustomDelayStr, overwriting the register count written above. FieldsWritten is not
             ' changed here.
             If (FunctionCode = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_WRITE_SINGLE_HOLDING_REGISTER) Then
                 Dim Data As Integer = convert_number(CustomDelayStr)
                 ' With no value (-1) the bytes keep the grid count, where a row read back from the
                 ' unit shows the value it writes.
                 If Data >= 0 Then
-                    payload(0 + 10) = CByte(Data >> 8)
-                    payload(0 + 11) = CByte(Data And &HFF)
+                    payload(10) = CByte(Data >> 8)
+                    payload(11) = CByte(Data And &HFF)
                 End If
             End If
 
@@ -397,17 +393,17 @@ Module modModbusConfigTree
                 ' to 18 are the character codes.
                 ReDim Preserve payload(0 To 14 + Len(NameLabel))
                 ' The parity byte is the enum value: 0 none, 1 even, 2 odd.
-                payload(0 + 13) = CByte(Parity)
-                payload(0 + 14) = CByte(Len(NameLabel))
+                payload(13) = CByte(Parity)
+                payload(14) = CByte(Len(NameLabel))
                 For CharIndex As Integer = 0 To Len(NameLabel) - 1
                     ' A character that does not fit in one byte goes as "?".
                     Dim CharCode As Integer = Asc(NameLabel.Substring(CharIndex, 1))
-                    payload(0 + 15 + CharIndex) = CByte(If(CharCode >= 0 And CharCode <= 255, CharCode, Asc("?")))
+                    payload(15 + CharIndex) = CByte(If(CharCode >= 0 And CharCode <= 255, CharCode, Asc("?")))
                 Next
             End If
 
             'If all parameters are present, return the byte array
-            If (ByteIndex = &H8) Then
+            If (FieldsWritten = 8) Then
                 Console.WriteLine(payload)
                 Return payload
             Else
@@ -549,8 +545,7 @@ Module modModbusConfigTree
         End With
     End Function
     ''' <summary>
-    ''' Numeric Modbus function codes, compared against the UInt32 and Byte values used above. The
-    ''' time-delay value is also what get_function_code returns as &amp;HFE.
+    ''' Numeric Modbus function codes, compared against the UInt32 and Byte values used above.
     ''' </summary>
     Public Enum MODBUS_FUNCTION_CODES
         MODBUS_FUNCTION_CODE_READ_COILS = 1
