@@ -38,7 +38,7 @@ Public Class winModbusAdd
         Console.WriteLine("Add Modbus Table Config...")
 
         'Default Fields
-        Dim config_table_add As Byte() = {33, 8, 0, 0, 37, 128, 0, 3, 0, 2, 0, 2, 5}
+        Dim config_table_add As Byte() = {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_LOGGER, FLECK_MAC_SUBTYPE_LOGGER.LOGGER_SET_BUS_CONFIG, 0, 0, 37, 128, 0, 3, 0, 2, 0, 2, 5}
 
 
         'setup
@@ -59,7 +59,7 @@ Public Class winModbusAdd
             config_table_add(5) = baud And &HFF
 
             'Increase by one if success
-            params_good += &H1
+            params_good += 1
         End If
 
         'Base Address
@@ -68,7 +68,7 @@ Public Class winModbusAdd
         ' rejected.
         If address >= 0 Then
             config_table_add(6) = address And &HFF
-            params_good += &H1
+            params_good += 1
         End If
 
         'function code
@@ -77,7 +77,7 @@ Public Class winModbusAdd
         ' combo, and 0 is rejected here.
         If function_code > 0 Then
             config_table_add(7) = function_code
-            params_good += &H1
+            params_good += 1
         End If
 
         'register address
@@ -87,7 +87,7 @@ Public Class winModbusAdd
         If reg_addr >= 0 Then
             config_table_add(8) = reg_addr >> 8
             config_table_add(9) = reg_addr And &HFF
-            params_good += &H1
+            params_good += 1
         End If
 
         'register count
@@ -96,7 +96,7 @@ Public Class winModbusAdd
         If reg_cnt >= 0 Then
             config_table_add(10) = reg_cnt >> 8
             config_table_add(11) = reg_cnt And &HFF
-            params_good += &H1
+            params_good += 1
         End If
 
         'data type
@@ -105,12 +105,12 @@ Public Class winModbusAdd
         ' is still written.
         config_table_add(12) = as_data_type
         'add the result as always good
-        params_good += &H1
+        params_good += 1
 
         ' For a single-register write, the count bytes carry the value to write instead, replacing
         ' the count stored above; data 0x0100 gives 1 and 0. This value is not checked or counted
         ' in params_good.
-        If function_code = 6 Then ' set register on load if write
+        If function_code = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_WRITE_SINGLE_HOLDING_REGISTER Then ' set register on load if write
             Dim _data As Integer = convert_number(data)
             config_table_add(10) = _data >> 8
             config_table_add(11) = _data And &HFF
@@ -182,7 +182,7 @@ Public Class winModbusAdd
             'send if len >0
             If Len(cmd_string) > 0 Then
                 'force back to real-time
-                Dim dummy As Boolean = Cmd(cmd_string, "RM:", True)
+                Cmd(cmd_string, "RM:", True)
             End If
 
         End If
@@ -230,17 +230,17 @@ Public Class winModbusAdd
         Dim val As Byte = 0
 
         If str = "READ_COILS" Then
-            val = &H1
+            val = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_READ_COILS
         ElseIf str = "READ_DISCRETE_INPUTS" Then
-            val = &H2
+            val = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_READ_DISCRETE_INTPUTS
         ElseIf str = "READ_HOLDING_REGISTERS" Then
-            val = &H3
+            val = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_READ_MULTIPLE_HOLDING_REGISTERS
         ElseIf str = "WRITE_HOLDING_REGISTER" Then
-            val = &H6
+            val = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_WRITE_SINGLE_HOLDING_REGISTER
         ElseIf str = "WRITE_HOLDING_REGISTERS" Then
-            val = &H10
+            val = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_WRITE_MULTIPLE_HOLDING_REGISTERS
         ElseIf str = "CUSTOM_TIME_DELAY" Then
-            val = &HFE
+            val = MODBUS_FUNCTION_CODES.MODBUS_FUNCTION_CODE_CUSTOM_TIME_DELAY
         End If
 
         Return val
@@ -258,15 +258,15 @@ Public Class winModbusAdd
         str = UCase(str)
 
         If str = "IGNORE" Then
-            val = &H0
+            val = MODBUS_RESPONSE_DATATYPE.RESPONSE_IGNORE
         ElseIf str = "UINT16" Then
-            val = &H2
+            val = MODBUS_RESPONSE_DATATYPE.RESPONSE_UINT16
         ElseIf str = "FLOAT" Then
-            val = &H5
+            val = MODBUS_RESPONSE_DATATYPE.RESPONSE_FLOAT
         ElseIf str = "UINT16 DIV10" Then
-            val = &HA
+            val = MODBUS_RESPONSE_DATATYPE.RESPONSE_UINT16_DIV10
         ElseIf str = "UINT32 DIV10" Then
-            val = &HB
+            val = MODBUS_RESPONSE_DATATYPE.RESPONSE_UINT32_DIV10
         End If
 
         Return val
