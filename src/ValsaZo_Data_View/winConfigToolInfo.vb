@@ -67,7 +67,7 @@ Public Class winConfigToolInfo
             Dim latestVersion = device_type_latest_software_string(AttachedDevice.HardwareIdString)
             ' Versions are compared in their VersionAsInteger form, and the suffix is added only
             ' when the device is strictly older.
-            If VersionAsInteger(AttachedDevice.Software) < VersionAsInteger(CStr(latestVersion)) Then
+            If VersionAsInteger(AttachedDevice.Software) < VersionAsInteger(latestVersion) Then
                 txtSoftware.Text &= " (update available)"
             End If
         Else
@@ -98,18 +98,18 @@ Public Class winConfigToolInfo
 
         modes &= "Rx Mode: " & vbTab & AttachedDevice.RxMode
         If isInteger(AttachedDevice.RxMode) Then
-            If CUInt(AttachedDevice.RxMode) = &H0 Then modes &= " (Off)"
-            If CUInt(AttachedDevice.RxMode) = &H1 Then modes &= " (Always On)"
-            If CUInt(AttachedDevice.RxMode) = &H2 Then modes &= " (Cycling)"
-            If CUInt(AttachedDevice.RxMode) = &H3 Then modes &= " (Long Cycle)"
+            If CUInt(AttachedDevice.RxMode) = RXMODE_t.OFF Then modes &= " (Off)"
+            If CUInt(AttachedDevice.RxMode) = RXMODE_t.NORMAL Then modes &= " (Always On)"
+            If CUInt(AttachedDevice.RxMode) = RXMODE_t.CYCLING Then modes &= " (Cycling)"
+            If CUInt(AttachedDevice.RxMode) = RXMODE_t.LONG_CYCLE Then modes &= " (Long Cycle)"
         End If
         modes &= vbCrLf
 
         modes &= "Packet Mode: " & vbTab & AttachedDevice.PacketMode
         If isInteger(AttachedDevice.PacketMode) Then
             If CUInt(AttachedDevice.PacketMode) = &H0 Then modes &= " (Raw)"
-            If CUInt(AttachedDevice.PacketMode) = &H1 Then modes &= " (Non-Mesh)"
-            If CUInt(AttachedDevice.PacketMode) = &H2 Then modes &= " (Mesh Enabled)"
+            If CUInt(AttachedDevice.PacketMode) = PKTMODE_t.NORMAL Then modes &= " (Non-Mesh)"
+            If CUInt(AttachedDevice.PacketMode) = PKTMODE_t.MESH Then modes &= " (Mesh Enabled)"
         End If
         modes &= vbCrLf
 
