@@ -29,7 +29,7 @@ Module modGlobalRoutines
 
     Public Declare Function SetSysColors Lib "user32" (ByVal nChanges As Long, ByVal lpSysColor As Long, ByVal lpColorValues As Long) As Long
 
-    Private Declare Function ActivateWindowTheme Lib "uxtheme" Alias "SetWindowTheme" (ByVal hWnd As IntPtr, Optional ByVal pszSubAppName As Integer = 0, Optional ByVal pszSubIdList As Integer = 0) As Integer
+    Private Declare Function SetWindowTheme Lib "uxtheme" (ByVal hWnd As IntPtr, Optional ByVal pszSubAppName As Integer = 0, Optional ByVal pszSubIdList As Integer = 0) As Integer
 
     ''' <summary>
     ''' The ANSI user-name API fills a caller-supplied string buffer and updates nSize; the
@@ -735,7 +735,7 @@ Module modGlobalRoutines
         Dim tx_time_ms As Double = 0
 
         If dataRate > 0 Then
-            tx_time_ms = ((1 / CDbl(dataRate)) * 8) * 1000
+            tx_time_ms = ((1 / dataRate) * 8) * 1000
         End If
 
         Return tx_time_ms
@@ -778,19 +778,19 @@ Module modGlobalRoutines
     ''' has no row or the cell does not hold a number.
     ''' </summary>
     Public Function GetLastKnownSignalLevel(uid As String) As Double
-        Dim defaultSignalLevel As Double = -130
+        Dim signalLevel As Double = -130
         With winMain.dataGridView
             For i As Integer = 0 To .RowCount - 1
                 If .Item(winMain.colID.Index, i).Value = uid Then
                     Console.WriteLine("UID " & uid & ", signal = " & .Item(winMain.colSignal.Index, i).Value)
                     If Not IsNumeric(.Item(winMain.colSignal.Index, i).Value) Then Exit For
 
-                    defaultSignalLevel = .Item(winMain.colSignal.Index, i).Value
+                    signalLevel = .Item(winMain.colSignal.Index, i).Value
                     Exit For
                 End If
             Next
         End With
-        Return defaultSignalLevel
+        Return signalLevel
     End Function
 
     ''' <summary>
@@ -801,12 +801,12 @@ Module modGlobalRoutines
     Public Function Remote_KeepAwake(ByVal seconds As UInteger, Optional Timeout_ms As UInteger = 2000) As Boolean
 
         If seconds <= 255 Then
-            Cmd(New Byte() {5,
-                            15,
+            Cmd(New Byte() {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_CONFIG,
+                            FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_CONFIG_MODE,
                             seconds And &HFF}, "RM:")
         Else
-            Cmd(New Byte() {5,
-                            15,
+            Cmd(New Byte() {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_CONFIG,
+                            FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_CONFIG_MODE,
                             (seconds >> 24) And &HFF,
                             (seconds >> 16) And &HFF,
                             (seconds >> 8) And &HFF,
@@ -829,7 +829,7 @@ Module modGlobalRoutines
 
     Public Sub Remote_Config_Mode_Stop()
         ' Sends 05 0F with no time bytes and pauses 50 ms; no reply is awaited.
-        Cmd(New Byte() {5, 15}, "")
+        Cmd(New Byte() {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_CONFIG, FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_CONFIG_MODE}, "")
         Sleep(50)
     End Sub
 
@@ -838,9 +838,9 @@ Module modGlobalRoutines
         ' to "RM:". Older or unparsable versions, which score 0, set "RPING:". The payload 03 05
         ' is the same either way.
         If VersionAsInteger(AttachedDevice.Software) >= VersionAsInteger("2.1.3") Then
-            Cmd(New Byte() {3, 5}, "RM:")
+            Cmd(New Byte() {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_ADDRESS, FLECK_MAC_SUBTYPE_ADDRESS.ADDRESS_PING}, "RM:")
         Else
-            Cmd(New Byte() {3, 5}, "RPING:")
+            Cmd(New Byte() {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_ADDRESS, FLECK_MAC_SUBTYPE_ADDRESS.ADDRESS_PING}, "RPING:")
         End If
         WaitForExpectedRemoteResponse()
     End Sub
@@ -851,14 +851,12 @@ Module modGlobalRoutines
     ''' the ACK wait.
     ''' </summary>
     Public Function Remote_SetFrequency(frequency As UInteger) As Boolean
-        Dim Frq As UInt32
-        Frq = frequency
-        Cmd(New Byte() {5,
-                        8,
-                        (Frq >> 24) And &HFF,
-                        (Frq >> 16) And &HFF,
-                        (Frq >> 8) And &HFF,
-                        Frq And &HFF}, "")
+        Cmd(New Byte() {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_CONFIG,
+                        FLECK_MAC_SUBTYPE_CONFIG.CONFIG_SET_FREQUENCY,
+                        (frequency >> 24) And &HFF,
+                        (frequency >> 16) And &HFF,
+                        (frequency >> 8) And &HFF,
+                        frequency And &HFF}, "")
 
         WaitForACKResponse()
 
@@ -892,7 +890,7 @@ Module modGlobalRoutines
 
     Public Sub Remote_GetFrequency()
         ' Sends remote command 05 24 and waits for an RM: line carrying the answer.
-        Cmd(New Byte() {5, &H24}, "RM:")
+        Cmd(New Byte() {FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_CONFIG, FLECK_MAC_SUBTYPE_CONFIG.CONFIG_GET_FREQUENCY}, "RM:")
         WaitForExpectedRemoteResponse()
     End Sub
 
@@ -1151,7 +1149,7 @@ Module modGlobalRoutines
     ''' </summary>
     Public Function AttachedDevice_SetSyncWord(value As UInteger) As Boolean
 
-        Cmd("ATSYNC=0x" & Hex(value).ToUpper.PadLeft(4, "0"), "NoThInG")
+        Cmd("ATSYNC=0x" & Hex(value).PadLeft(4, "0"), "NoThInG")
         WaitForResponse(50)
         Return Not AT_timed_out
 
@@ -1436,7 +1434,6 @@ Module modGlobalRoutines
 
         Dim p() As String = {}
         p = Split(line, ",")
-        Dim nodeAddress As String
 
         RXM = False
 
@@ -1532,7 +1529,7 @@ Module modGlobalRoutines
                             line &= q(i)
                         Next
                     ElseIf (Hex2Dec(q(0)) And &H80) > 0 Then
-                        line = "build " & CType(Convert.ToUInt32(line, 16) And (UInt32.MaxValue >> 1), UInteger).ToString
+                        line = "build " & (Convert.ToUInt32(line, 16) And (UInt32.MaxValue >> 1)).ToString
                     Else
                         line = ""
                         For i = 0 To UBound(q)
@@ -1589,7 +1586,6 @@ Module modGlobalRoutines
                 If UBound(p) = 0 Then
 
                     Dim BaseTime As New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)
-                    Dim CurrentServerEpoch As UInt32 = (Date.UtcNow - BaseTime).TotalSeconds
 
                     Dim DeviceEpoch As UInt32
 
@@ -2200,7 +2196,7 @@ Module modGlobalRoutines
 
         Dim strs() As String = {}
         Dim p() As String = {}
-        Dim strh As String = ""
+        Dim lineLabel As String = ""
 
         Dim str As String = ""
         Dim matchDetected As Boolean
@@ -2260,15 +2256,15 @@ Module modGlobalRoutines
                                 ' without ": " becomes its own label.
                                 p = Split(str, ": ")
 
-                                strh = p(0)
+                                lineLabel = p(0)
                                 ' RSENSOR and RSDC are checked before any command-based branch, so
                                 ' they are parsed even while ATCD? or ATCD= is pending. Labels
                                 ' tested later, such as RM, are reached only when no earlier
                                 ' command branch applies.
-                                If strh.StartsWith("RSENSOR") Then
+                                If lineLabel.StartsWith("RSENSOR") Then
                                     RSENSOR(p(1))
 
-                                ElseIf strh.StartsWith("RSDC") Then
+                                ElseIf lineLabel.StartsWith("RSDC") Then
                                     DetailedHeader(str)
                                     RSDC(str)
                                 ElseIf LastATcommand.StartsWith("ATCD?") Then
@@ -2278,7 +2274,7 @@ Module modGlobalRoutines
                                         ' Action completed
                                         matchDetected = True
                                     End If
-                                ElseIf strh.StartsWith("RRXM") Or (strh.StartsWith("BRRXM")) Then
+                                ElseIf lineLabel.StartsWith("RRXM") Or (lineLabel.StartsWith("BRRXM")) Then
                                     ' An RRXM line answers a request Cmd registered as "RM:", so
                                     ' the awaited prefix is switched to match it; RTIME, RPL and
                                     ' RRI do the same below.
@@ -2296,33 +2292,33 @@ Module modGlobalRoutines
                                         matchDetected = True
                                     End If
 
-                                ElseIf strh.StartsWith("RPING") Then
+                                ElseIf lineLabel.StartsWith("RPING") Then
                                     DetailedHeader(str)
                                     matchDetected = RPING(str) ' updates the software version
-                                ElseIf strh.StartsWith("RBUTTON") Then
+                                ElseIf lineLabel.StartsWith("RBUTTON") Then
                                     RBUTTON(str)
-                                ElseIf strh.StartsWith("RTIME") Then
+                                ElseIf lineLabel.StartsWith("RTIME") Then
                                     ' the card will get the RTC time as payload of a RM:...
                                     If ExpectedRemoteResponse = "RM:" Then ExpectedRemoteResponse = "RTIME:"
                                     matchDetected = RTIME(str) ' updates the displayed date and time
 
-                                ElseIf strh.StartsWith("RM") Or (strh.StartsWith("BRM")) Then
+                                ElseIf lineLabel.StartsWith("RM") Or (lineLabel.StartsWith("BRM")) Then
                                     matchDetected = RM(str) ' expand to new message format
 
-                                ElseIf strh.StartsWith("RPL") Then
+                                ElseIf lineLabel.StartsWith("RPL") Then
                                     ' the card will signal its power level as payload of a RM:...
                                     If ExpectedRemoteResponse = "RM:" Then ExpectedRemoteResponse = "RPL:"
                                     matchDetected = RPL(str)
 
-                                ElseIf strh.StartsWith("RRI") Then
+                                ElseIf lineLabel.StartsWith("RRI") Then
                                     ' the card will signal its re-transmission interval as payload of a RM:...
                                     If ExpectedRemoteResponse = "RM:" Then ExpectedRemoteResponse = "RRI:"
                                     matchDetected = RRI(str) ' updates the re-transmission interval
 
-                                ElseIf strh.StartsWith("RFRACO") Then
+                                ElseIf lineLabel.StartsWith("RFRACO") Then
                                     matchDetected = RFRACO(str)
 
-                                ElseIf strh.StartsWith("RPOW") Or strh.StartsWith("POWER CAL ") Then
+                                ElseIf lineLabel.StartsWith("RPOW") Or lineLabel.StartsWith("POWER CAL ") Then
                                     matchDetected = RPOW(str)
 
                                 ElseIf LastATcommand.StartsWith("ATCD=") Then
@@ -2341,7 +2337,7 @@ Module modGlobalRoutines
                                         matchDetected = True
                                     End If
 
-                                ElseIf strh.StartsWith("ACK") Or strh.StartsWith("NAK") Then
+                                ElseIf lineLabel.StartsWith("ACK") Or lineLabel.StartsWith("NAK") Then
                                     ' ACK and NAK lines never set matchDetected; ProcessACK
                                     ' signals them through ACK_response_received instead.
                                     ProcessACK(str, LastATcommand)
@@ -2593,9 +2589,9 @@ Module modGlobalRoutines
     Public Function Get_local_EpochTime() As UInt32
 
         Dim BaseTime As New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)
-        Dim CurrentServerEpoch As UInt32 = (Date.Now - BaseTime).TotalSeconds
+        Dim LocalEpoch As UInt32 = (Date.Now - BaseTime).TotalSeconds
 
-        Return CurrentServerEpoch
+        Return LocalEpoch
 
     End Function
     Public Function Get_local_TimeOffset() As Integer
@@ -3028,9 +3024,9 @@ Module modGlobalRoutines
                 Next
 
                 Select Case z(0)
-                    Case 33
+                    Case FLECK_MAC_MESSAGE_TYPE.MSG_TYPE_LOGGER
                         Select Case z(1)
-                            Case 4
+                            Case FLECK_MAC_SUBTYPE_LOGGER.LOGGER_GET_CONFIG
                                 If ack = -1 Then RDLCONFIG_NAK()
                         End Select
 
@@ -3100,29 +3096,29 @@ Module modGlobalRoutines
     ''' 0x04 or 0x05 are matched again with the low byte ignored, so 0x04100801 gives "ConfigTool".
     ''' </summary>
     Public Function GetUnitTypeDescription(TypeId As UInteger) As String
-        Dim str As String = "0x" & Hex(TypeId).ToString
+        Dim str As String = "0x" & Hex(TypeId)
 
         Select Case TypeId
-            Case 257 : str = "DataSlave"
-            Case 266 : str = "DataHub"
-            Case 256 : str = "ConfigTool"
-            Case 265 : str = "PT100"
-            Case 263 : str = "UART"
-            Case 264 : str = "Xe Two"
-            Case 261 : str = "HCF"
-            Case 262 : str = "Q1001"
-            Case 274 : str = "Q1002"
-            Case 276 : str = "Q1003"
-            Case 268 : str = "RS232"
-            Case 269 : str = "Gateway"
-            Case 271 : str = "MODULE"
-            Case 272 : str = "3G Gateway"
-            Case 275 : str = "GSM Gateway"
-            Case 273 : str = "GSM Gateway Fleck"
-            Case 277 : str = "DataRelay"
-            Case 278 : str = "MiniDataSlave"
-            Case 279 : str = "DataGateway"
-            Case 280 : str = "DataGateway"
+            Case TYPES.TYPE_DATA_SLAVE : str = "DataSlave"
+            Case TYPES.TYPE_DATAHUB : str = "DataHub"
+            Case TYPES.TYPE_CONFIG_TOOL : str = "ConfigTool"
+            Case TYPES.TYPE_PT100 : str = "PT100"
+            Case TYPES.TYPE_UART : str = "UART"
+            Case TYPES.TYPE_TEMPERATURE_HUMIDITY : str = "Xe Two"
+            Case TYPES.TYPE_HIGH_CAPACITY_FLECK : str = "HCF"
+            Case TYPES.TYPE_Q1001 : str = "Q1001"
+            Case TYPES.TYPE_Q1002 : str = "Q1002"
+            Case TYPES.TYPE_Q1003 : str = "Q1003"
+            Case TYPES.TYPE_RS232_TRANSCEIVER : str = "RS232"
+            Case TYPES.TYPE_ETHERNET_GATEWAY : str = "Gateway"
+            Case TYPES.TYPE_MODULE_TEST : str = "MODULE"
+            Case TYPES.TYPE_3G_GATEWAY : str = "3G Gateway"
+            Case TYPES.TYPE_GSM_GATEWAY : str = "GSM Gateway"
+            Case TYPES.TYPE_GSM_GATEWAY_FLECK : str = "GSM Gateway Fleck"
+            Case TYPES.TYPE_DATARELAY : str = "DataRelay"
+            Case TYPES.TYPE_MINI_DATA_SLAVE : str = "MiniDataSlave"
+            Case TYPES.TYPE_DATA_GATEWAY : str = "DataGateway"
+            Case TYPES.TYPE_DATA_GATEWAY_FLECK : str = "DataGateway"
         End Select
 
 
@@ -3130,13 +3126,13 @@ Module modGlobalRoutines
             ' It is a 04-10xx
             Select Case TypeId And &HFFFFFFFFFFFFFF00UL
                 ' Interim 04-1008 IDs
-                Case &H4100800, &H5100400 : str = "ConfigTool"
-                Case &H4100400, &H5100200 : str = "DataSlave"
+                Case PCB_ASSEMBLY_CONFIG_TOOL, UNIT_ASSEMBLY_CONFIG_TOOL : str = "ConfigTool"
+                Case PCB_ASSEMBLY_DATASLAVE, UNIT_ASSEMBLY_DATASLAVE : str = "DataSlave"
 
-                Case &H4103200, &H5103200 : str = "MiniDataSlave"
-                Case &H4103300, &H5102400 : str = "DataRelay"
-                Case &H4104500, &H5102600 : str = "DataGateway"
-                Case &H4102900, &H5102100 : str = "GSM Gateway"
+                Case PCB_ASSEMBLY_MINIDATASLAVE, UNIT_ASSEMBLY_MINIDATASLAVE : str = "MiniDataSlave"
+                Case PCB_ASSEMBLY_DATARELAY, UNIT_ASSEMBLY_DATARELAY : str = "DataRelay"
+                Case PCB_ASSEMBLY_DATAGATEWAY, UNIT_ASSEMBLY_DATAGATEWAY : str = "DataGateway"
+                Case PCB_ASSEMBLY_GSM_GATEWAY, UNIT_ASSEMBLY_GSM_GATEWAY : str = "GSM Gateway"
             End Select
         End If
         Return str
@@ -3162,7 +3158,7 @@ Module modGlobalRoutines
     Public Function SoftwareVersion_CodeToStr(value As UInt32) As String
         Dim str As String = ""
 
-        str += "" & CStr((value And &HFF0000) >> 16) & "."
+        str += CStr((value And &HFF0000) >> 16) & "."
         str += CStr((value And &HFF00) >> 8) & "."
         str += CStr((value And &HFF) >> 0)
 
@@ -3213,13 +3209,13 @@ Module modGlobalRoutines
     ''' Values outside 0 to 3 give an empty string.
     ''' </summary>
     Public Function RxModeToStr(RxMode As UInteger) As String
-        If RxMode = &H0 Then
+        If RxMode = FleckRxMode.FLECK_RXMODE_OFF Then
             Return "FLECK_RXMODE_OFF"
-        ElseIf RxMode = &H1 Then
+        ElseIf RxMode = FleckRxMode.FLECK_RXMODE_NORMAL Then
             Return "FLECK_RXMODE_NORMAL"
-        ElseIf RxMode = &H2 Then
+        ElseIf RxMode = FleckRxMode.FLECK_RXMODE_CYCLING Then
             Return "FLECK_RXMODE_CYCLING"
-        ElseIf RxMode = &H3 Then
+        ElseIf RxMode = FleckRxMode.FLECK_RXMODE_LONG_CYCLE Then
             Return "FLECK_RXMODE_LONG_CYCLE"
         Else
             Return ""
