@@ -190,17 +190,17 @@ Next_Firmware:
                     Log("[Current GUI: " & Application.ProductVersion & "]" & vbCrLf)
                     Log("[Latest GUI: " & .Version & "]" & vbCrLf)
                     Dim strVersion As String
-                    Dim lngCurrentVersion As Decimal = 0
-                    Dim lngLatestVersion As Decimal = 0
+                    Dim decCurrentVersion As Decimal = 0
+                    Dim decLatestVersion As Decimal = 0
                     strVersion = Application.ProductVersion.Replace(".", "")
                     If isNumber(strVersion) Then
-                        lngCurrentVersion = VersionNumber(Application.ProductVersion)
+                        decCurrentVersion = VersionNumber(Application.ProductVersion)
                         strVersion = .Version.Replace(".", "")
                         If isNumber(strVersion) Then
-                            lngLatestVersion = VersionNumber(.Version)
+                            decLatestVersion = VersionNumber(.Version)
                         Else
-                            lngLatestVersion = 0
-                            lngCurrentVersion = 0
+                            decLatestVersion = 0
+                            decCurrentVersion = 0
                         End If
                     End If
                     If Application.ProductVersion.Substring(Application.ProductVersion.Length - 2, 2) = "99" Then
@@ -215,7 +215,7 @@ Next_Firmware:
                                 End If
                             End If
                         End If
-                    ElseIf lngCurrentVersion < lngLatestVersion Then
+                    ElseIf decCurrentVersion < decLatestVersion Then
                         If .WebBased Then
                             If MyMsgBox("There is a new version of this GUI available on our website." & ControlChars.NewLine & ControlChars.NewLine & "Version: " & .Version & " (~" & .Size & ")" & ControlChars.NewLine & ControlChars.NewLine & "Would you like to download this now?", vbYesNo + vbQuestion, "Updates available") = vbYes Then
                                 strProgramToRun = "explorer.exe" : strArguments = Chr(34) & Replace(LatestGUI.Location & LatestGUI.FileName, Chr(34), "%22") & Chr(34)
@@ -231,7 +231,7 @@ Next_Firmware:
                         End If
                     ElseIf Application.ProductVersion = .Version Then
                         If VerbalWarnings Then MyMsgBox("You are currently running the latest version.", vbInformation)
-                    ElseIf lngCurrentVersion > lngLatestVersion Then
+                    ElseIf decCurrentVersion > decLatestVersion Then
                         If VerbalWarnings Then MyMsgBox("You are using a version of this GUI that has not been released." & ControlChars.NewLine & ControlChars.NewLine & "(Released version: " & .Version & ")", vbInformation, "Updates available")
                     Else
                         If VerbalWarnings Then MyMsgBox("Unknown error" & vbCrLf & vbCrLf & "Current GUI: " & Application.ProductVersion & vbCrLf & "Latest GUI: " & .Version, vbInformation)
@@ -249,7 +249,7 @@ Next_Firmware:
 
             End With
         Catch ex As Exception
-            If VerbalWarnings Then If VerbalWarnings Then MyMsgBox("An error occured whilst trying to check for GUI updates", vbInformation)
+            If VerbalWarnings Then MyMsgBox("An error occured whilst trying to check for GUI updates", vbInformation)
         End Try
     End Sub
 

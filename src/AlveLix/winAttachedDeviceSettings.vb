@@ -557,16 +557,16 @@ Public Class winAttachedDeviceSettings
             url = "https://" & url
         End If
         Console.WriteLine("Requesting data from """ & url & """")
-        Dim parameter As Object = GetJsonResponse(url, "updated_at")
-        Console.WriteLine("updated_at time: " & parameter)
+        Dim updatedAt As Object = GetJsonResponse(url, "updated_at")
+        Console.WriteLine("updated_at time: " & updatedAt)
         Dim utcDateTime As DateTime = New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)
-        If parameter = Nothing Then
+        If updatedAt = Nothing Then
             Return -1
         Else
             Try
                 ' AdjustToUniversal turns a timestamp with an offset into UTC so it can be
                 ' compared with UtcNow; an empty or malformed value throws and returns -1.
-                utcDateTime = DateTime.Parse(parameter, Nothing, System.Globalization.DateTimeStyles.AdjustToUniversal)
+                utcDateTime = DateTime.Parse(updatedAt, Nothing, System.Globalization.DateTimeStyles.AdjustToUniversal)
             Catch ex As Exception
                 Console.WriteLine(ex.Message)
                 Return -1
@@ -807,8 +807,7 @@ Public Class winAttachedDeviceSettings
     Private Sub SetToUTCToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SetToUTCToolStripMenuItem.Click
         txtRTCC.Text = ""
         set_rtcc_to_utc()
-        Dim response As String = get_rtcc_status_string()
-        txtRTCC.Text = response
+        txtRTCC.Text = get_rtcc_status_string()
     End Sub
 
     Private Function set_rtcc_to_utc() As Boolean

@@ -142,7 +142,7 @@ Public Class winMain
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click
-        MyMsgBox("Version " & Application.ProductVersion.ToString, MsgBoxStyle.Information, Nothing)
+        MyMsgBox("Version " & Application.ProductVersion, MsgBoxStyle.Information, Nothing)
     End Sub
 
     Private Sub ClearLogToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClearLogToolStripMenuItem.Click
