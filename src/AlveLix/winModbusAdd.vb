@@ -2,7 +2,7 @@ Namespace AlveLix
 ''' <summary>
 ''' Collects one or more Modbus polling entries, packs each into a fixed 13-byte table-add record
 ''' and sends the resulting instructions to the logger through Cmd. The on-screen fields are the
-''' shared state. CovertPresetToInstruction reads them at the moment it is called, so a preset fills
+''' shared state. ConvertPresetToInstruction reads them at the moment it is called, so a preset fills
 ''' the fields, converts them, then refills them for the next register, appending each result to
 ''' PresetCommandList. When Done is pressed, a non-empty PresetCommandList is sent entry by entry
 ''' behind a progress window; otherwise one instruction is built from whatever the fields hold.
@@ -28,7 +28,7 @@ Public Class winModbusAdd
     ''' and 12 data type. All other bytes keep their template values. Each slot is written only if
     ''' its field passes its check.
     ''' </summary>
-    Private Function CovertPresetToInstruction() As String
+    Private Function ConvertPresetToInstruction() As String
         Dim generated_ins = "" 'return empty string if it fails
 
         ' Counts the six fields that passed their checks; only a count of exactly 6 lets an
@@ -177,7 +177,7 @@ Public Class winModbusAdd
             Dim cmd_string As String = ""
 
             'convert to instruction
-            cmd_string = CovertPresetToInstruction()
+            cmd_string = ConvertPresetToInstruction()
 
             'send if len >0
             If Len(cmd_string) > 0 Then
@@ -193,7 +193,7 @@ Public Class winModbusAdd
     End Sub
 
     ''' <summary>
-    ''' Only recolours the text as feedback and blocks nothing; CovertPresetToInstruction checks the
+    ''' Only recolours the text as feedback and blocks nothing; ConvertPresetToInstruction checks the
     ''' baud again on its own.
     ''' </summary>
     Private Sub txtBaud_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBaud.TextChanged
@@ -222,7 +222,7 @@ Public Class winModbusAdd
 
     ''' <summary>
     ''' Exact, case-sensitive match against the combo item names; any other text returns 0, which
-    ''' CovertPresetToInstruction rejects. WRITE_HOLDING_REGISTER gives 6, the value that makes the
+    ''' ConvertPresetToInstruction rejects. WRITE_HOLDING_REGISTER gives 6, the value that makes the
     ''' data field replace the register count.
     ''' </summary>
     Private Function get_function_code(ByVal str As String) As Byte
@@ -290,7 +290,7 @@ Public Class winModbusAdd
 
     ''' <summary>
     ''' Clears the list, then for the matched preset fills the fields and appends
-    ''' CovertPresetToInstruction's result, one entry per register. The fields finish showing the
+    ''' ConvertPresetToInstruction's result, one entry per register. The fields finish showing the
     ''' last entry. Matching is on upper-cased text in branch order. Combined presets end in ']', so
     ''' they fall into the branches that queue every register. An unmatched or blank selection
     ''' leaves the list empty.
@@ -314,7 +314,7 @@ Public Class winModbusAdd
                 Me.cmbDataType.SelectedIndex = 2 'float
 
                 'log command list
-                PresetcommandList_Add(CovertPresetToInstruction)
+                PresetcommandList_Add(ConvertPresetToInstruction)
 
             ElseIf str.EndsWith("TEMPERATURE") Then
                 Me.txtBaud.Text = "19200"
@@ -325,7 +325,7 @@ Public Class winModbusAdd
                 Me.cmbDataType.SelectedIndex = 2 'float
 
                 'log command list
-                PresetcommandList_Add(CovertPresetToInstruction)
+                PresetcommandList_Add(ConvertPresetToInstruction)
 
             ElseIf str.EndsWith("VOLTAGE") Then
                 Me.txtBaud.Text = "19200"
@@ -336,7 +336,7 @@ Public Class winModbusAdd
                 Me.cmbDataType.SelectedIndex = 2 'float
 
                 'log command list
-                PresetcommandList_Add(CovertPresetToInstruction)
+                PresetcommandList_Add(ConvertPresetToInstruction)
 
             Else 'default all
                 ' Reached by 'PT12 [Pressure,Temperature]'; it queues the 0x0000 read first and
@@ -349,7 +349,7 @@ Public Class winModbusAdd
                 Me.cmbDataType.SelectedIndex = 2 'float
 
                 'log command list
-                PresetcommandList_Add(CovertPresetToInstruction)
+                PresetcommandList_Add(ConvertPresetToInstruction)
 
                 Me.txtBaud.Text = "19200"
                 Me.txtSensorAddress.Text = "0x02"
@@ -359,7 +359,7 @@ Public Class winModbusAdd
                 Me.cmbDataType.SelectedIndex = 2 'float
 
                 'log command list
-                PresetcommandList_Add(CovertPresetToInstruction)
+                PresetcommandList_Add(ConvertPresetToInstruction)
 
             End If
             ''''''''''''DRUCK PR-36XIW and PR-36XS'''''''''''''
@@ -375,7 +375,7 @@ Public Class winModbusAdd
                 Me.cmbDataType.SelectedIndex = 2 'float
 
                 'log command list
-                PresetcommandList_Add(CovertPresetToInstruction)
+                PresetcommandList_Add(ConvertPresetToInstruction)
 
             ElseIf (str.Contains("PR-36XIW")) And str.EndsWith("TEMPERATURE") Then
                 Me.txtBaud.Text = "9600"
@@ -386,7 +386,7 @@ Public Class winModbusAdd
                 Me.cmbDataType.SelectedIndex = 2 'float
 
                 'log command list
-                PresetcommandList_Add(CovertPresetToInstruction)
+                PresetcommandList_Add(ConvertPresetToInstruction)
 
             Else 'default to everything
                 Me.txtBaud.Text = "9600"
@@ -397,7 +397,7 @@ Public Class winModbusAdd
                 Me.cmbDataType.SelectedIndex = 2 'float
 
                 'log command list
-                PresetcommandList_Add(CovertPresetToInstruction)
+                PresetcommandList_Add(ConvertPresetToInstruction)
 
                 Me.txtBaud.Text = "9600"
                 Me.txtSensorAddress.Text = "0x01"
@@ -407,7 +407,7 @@ Public Class winModbusAdd
                 Me.cmbDataType.SelectedIndex = 2 'float
 
                 'log command list
-                PresetcommandList_Add(CovertPresetToInstruction)
+                PresetcommandList_Add(ConvertPresetToInstruction)
             End If
 
         ElseIf str.Contains("PR-46X") Then
@@ -419,7 +419,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             Me.txtBaud.Text = "9600"
             Me.txtSensorAddress.Text = "0x01"
@@ -429,7 +429,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
             ''''''''''''DRUCK CTD'''''''''''''
         ElseIf str.Contains("CTD") Then
             Me.txtBaud.Text = "9600"
@@ -440,7 +440,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             Me.txtBaud.Text = "9600"
             Me.txtSensorAddress.Text = "0x01"
@@ -450,7 +450,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             Me.txtBaud.Text = "9600"
             Me.txtSensorAddress.Text = "0x01"
@@ -460,7 +460,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             ''''''''''''BaroScout 2x'''''''''''''
         ElseIf str.Contains("BAROSCOUT 2X") Then
@@ -473,7 +473,7 @@ Public Class winModbusAdd
             Me.txtRegisterAddress.Text = "1000"
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             ' Selecting CUSTOM_TIME_DELAY makes the function-code handler hide fields and set the
             ' address to 1000, so the address is written again afterwards. The hidden baud and
@@ -481,7 +481,7 @@ Public Class winModbusAdd
             Me.cmbFunctionCode.SelectedIndex = 4 'CUSTOM_DELAY
             Me.txtRegisterAddress.Text = "1000"
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             Me.txtBaud.Text = "38400"
             Me.txtSensorAddress.Text = "0x01"
@@ -493,7 +493,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             Me.txtBaud.Text = "38400"
             Me.txtSensorAddress.Text = "0x01"
@@ -503,7 +503,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
             ''''''''''TEMPHION'''''''''''
         ElseIf str.Contains("TEMPHION") Then
             ' Four consecutive two-register float reads, from 62592 through 62598, are queued in
@@ -516,7 +516,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             Me.txtBaud.Text = "38400"
             Me.txtSensorAddress.Text = "0x01"
@@ -526,7 +526,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             Me.txtBaud.Text = "38400"
             Me.txtSensorAddress.Text = "0x01"
@@ -536,7 +536,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
             Me.txtBaud.Text = "38400"
             Me.txtSensorAddress.Text = "0x01"
@@ -546,7 +546,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
         ElseIf str.Contains("DO2") And str.EndsWith("PRESSURE") Then
             ' These DO2 tests come after the PT12, PR and CTD tests, so each DO2 item is reached
@@ -559,7 +559,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
         ElseIf str.Contains("DO2") And str.EndsWith("DO") Then
             Me.txtBaud.Text = "38400"
@@ -570,7 +570,7 @@ Public Class winModbusAdd
             Me.cmbDataType.SelectedIndex = 2 'float
 
             'log command list
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
         ElseIf str.Contains("DELAY") And str.EndsWith("2000MS") Then
             ' The index change runs the handler that writes 1000 to the address, so 2000 must be
             ' written after it. The delay keeps whatever baud and sensor address the hidden fields
@@ -578,7 +578,7 @@ Public Class winModbusAdd
             Me.cmbFunctionCode.SelectedIndex = 4 'CUSTOM_DELAY
             Me.txtRegisterAddress.Text = "2000" 'default 2000ms
 
-            PresetcommandList_Add(CovertPresetToInstruction)
+            PresetcommandList_Add(ConvertPresetToInstruction)
 
         End If
 
@@ -625,7 +625,7 @@ Public Class winModbusAdd
 
             ' A single-register write always sends count 1 and UINT16, and locking the controls
             ' stops them from being changed. The data field supplies the value
-            ' CovertPresetToInstruction puts in the count bytes.
+            ' ConvertPresetToInstruction puts in the count bytes.
             Me.txtRegisterCount.Text = "1"
             Me.txtRegisterCount.Enabled = False
 

@@ -2544,25 +2544,25 @@ Module modGlobalRoutines
     End Sub
 
 
-    Private Delegate Sub SendCommandDelegate(text As UInteger)
+    Private Delegate Sub SendCommandDelegate(value As UInteger)
 
     ''' <summary>
     ''' Marshals to winMain's thread through Invoke when called from another thread, then writes the
     ''' number as text plus CRLF. Unlike Cmd, it neither clears the reply flags nor sets an expected
     ''' prefix, and write errors are ignored.
     ''' </summary>
-    Public Sub SendCommand_ThreadSafe(ByVal str As UInteger)
+    Public Sub SendCommand_ThreadSafe(ByVal value As UInteger)
         ' InvokeRequired required compares the thread ID of the
         ' calling thread to the thread ID of the creating thread.
         ' If these threads are different, it returns true.
         If winMain.InvokeRequired Then
             Dim d As New SendCommandDelegate(AddressOf SendCommand_ThreadSafe)
-            winMain.Invoke(d, New Object() {str})
+            winMain.Invoke(d, New Object() {value})
         Else
             Try
-                Log(str & vbCrLf)
-                winMain.SerialPort1.Write(str & vbCrLf)
-                LastATcommand = str
+                Log(value & vbCrLf)
+                winMain.SerialPort1.Write(value & vbCrLf)
+                LastATcommand = value
                 Console.WriteLine("LastATcommand = """ & LastATcommand & """")
             Catch
             End Try

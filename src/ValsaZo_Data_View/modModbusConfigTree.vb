@@ -269,7 +269,7 @@ Module modModbusConfigTree
     ''' <summary>
     ''' Packs one grid row into a command byte array, or returns an empty array when the row index
     ''' does not fit or a field fails to parse. FieldsWritten counts the fields written. It needs
-    ''' eight successes: two for the row index, then one each for function code, baud or delay,
+    ''' eight successes: one each for the bus mode, row index, function code, baud or delay,
     ''' sensor address, register address, register count and data type. Reading .Value.ToString on
     ''' an empty cell throws here, so callers should run DataGridView_Modbus_Validate first.
     ''' </summary>
@@ -290,12 +290,12 @@ Module modModbusConfigTree
         Dim CustomDelayStr As String = ""   'Dont have custom delay currently
         Dim NameLabel As String = winAdvancedPanel.dataGridView_Modbus.Item(winAdvancedPanel.colModbusDescription.Index, RowIndex).Value
 
-        ' Bytes 2 and 3 carry the row index with the high byte forced to 0, so only rows 0 to 255
-        ' can be encoded.
+        ' Byte 2 carries the bus mode and byte 3 the row index, so only rows 0 to 255 can be
+        ' encoded.
         If (RowIndex > 255) Then
             Return {}
         Else
-            payload(2) = 0
+            payload(2) = LOGGER_BUS_MODE.LOGGER_BUS_MODE_MODBUS
             FieldsWritten += 1
             payload(3) = CByte(RowIndex)
             FieldsWritten += 1
