@@ -42,7 +42,6 @@ Module modFleckMAC_messages
 
             Dim temp_byte_array(-1) As Byte
             Dim temp_uint As UInt32 = 0
-            Dim origin_address As Integer = CInt(PayloadIn(2))
             ReDim temp_byte_array(3)
             Array.Copy(PayloadIn, 15, temp_byte_array, 0, UBound(temp_byte_array))
             Array.Reverse(temp_byte_array)
@@ -51,7 +50,6 @@ Module modFleckMAC_messages
             Dim SoftwareVersion As String
             SoftwareVersion = PayloadIn(21) & "." & PayloadIn(20) & "." & PayloadIn(19)
             Dim UnitType As String = ValsaZo_Data_View.modGlobalRoutines.GetUnitTypeDescription((CUInt(PayloadIn(26)) << 24) Or (CUInt(PayloadIn(25)) << 16) Or (CUInt(PayloadIn(24)) << 8) Or (CUInt(PayloadIn(23))))
-            Dim IdleSleepMinutes As UInt32 = PayloadIn(27)
 
             If isFormLoaded(winAdvancedPanel) Then
                 winAdvancedPanel.txtSoftwareVersion.Text = SoftwareVersion
@@ -194,7 +192,6 @@ Module modFleckMAC_messages
         If (UBound(PayloadIn) = 5) Or (UBound(PayloadIn) = 9) Then
 
             Dim epoch As DateTime = New DateTime(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)
-            Dim _secondsSinceEpoch As UInt32 = CUInt((DateTime.UtcNow - epoch).TotalSeconds)
             Dim resultsDT As DateTime = epoch
             Dim resultsSeconds As UInt32
             Dim resultsTimeZone As Integer = 3600
@@ -244,7 +241,6 @@ Module modFleckMAC_messages
             Dim ActualListenBeforeRadioOffMode As RXMODE_t
             Dim ActualListenBeforeRadioOffCounter As UInt32
             ActualListenBeforeRadioOffMode = CType(PayloadIn(2), RXMODE_t)
-            ActualListenBeforeRadioOffCounter = PayloadIn(3)
             ActualListenBeforeRadioOffCounter = (CUInt(PayloadIn(3)) << 24) Or (CUInt(PayloadIn(4)) << 16) Or (CUInt(PayloadIn(5)) << 8) Or (CUInt(PayloadIn(6)))
             Select Case ActualListenBeforeRadioOffMode
                 Case RXMODE_t.OFF
@@ -287,7 +283,6 @@ Module modFleckMAC_messages
                     winAdvancedPanel.timAwakeCounter.Enabled = False
                 End If
                 winAdvancedPanel.lblNodeState.Text = ActualNodeState
-                Dim IsAwake As Boolean = True
             End If
         End If
     End Sub
@@ -310,8 +305,6 @@ Module modFleckMAC_messages
     End Sub
 
     Public Sub FleckMac_RxLogger(payloadIn() As Byte)
-
-        Dim MessageData As String = ""
 
         Select Case payloadIn(1)
 
@@ -369,9 +362,9 @@ Module modFleckMAC_messages
                 Dim register_count As UInt32
                 Dim name As String = ""
 
-                Dim parameter_number As UInt32 = payloadIn(2)
+                Dim bus_mode As UInt32 = payloadIn(2)
 
-                Select Case CType(parameter_number, DL_CONFIG)
+                Select Case CType(bus_mode, DL_CONFIG)
 
                     Case DL_CONFIG.MODBUS_0_CONFIG_GET_RETURN
 

@@ -87,17 +87,17 @@ Module modSDI12ConfigTree
     Public Sub SDI12Grid_AddRow(Baud As UInteger, SensorAddress As String, Command As String, DataMask As Byte, Optional NameLabel As String = "")
         With winAdvancedPanel.dataGridView_SDI12
             .Rows.Add()
-            Dim nRows As Integer = .Rows.Count - 1
+            Dim RowIndex As Integer = .Rows.Count - 1
             Try
-                .Item(winAdvancedPanel.colSDI12Baud.Index, nRows).Value = CStr(Baud)
-                .Item(winAdvancedPanel.colSDI12SensorAddress.Index, nRows).Value = SensorAddress
-                .Item(winAdvancedPanel.colSDI12Command.Index, nRows).Value = Command
-                .Item(winAdvancedPanel.colSDI12Description.Index, nRows).Value = NameLabel
+                .Item(winAdvancedPanel.colSDI12Baud.Index, RowIndex).Value = CStr(Baud)
+                .Item(winAdvancedPanel.colSDI12SensorAddress.Index, RowIndex).Value = SensorAddress
+                .Item(winAdvancedPanel.colSDI12Command.Index, RowIndex).Value = Command
+                .Item(winAdvancedPanel.colSDI12Description.Index, RowIndex).Value = NameLabel
                 If Command.StartsWith("D") Then
-                    .Item(winAdvancedPanel.colSDI12DataMask.Index, nRows).Value = Convert_DecimalToHexString(DataMask, 8)
+                    .Item(winAdvancedPanel.colSDI12DataMask.Index, RowIndex).Value = Convert_DecimalToHexString(DataMask, 8)
                 Else
                     If DataMask = 0 Then
-                        .Item(winAdvancedPanel.colSDI12DataMask.Index, nRows).Value = "NA"
+                        .Item(winAdvancedPanel.colSDI12DataMask.Index, RowIndex).Value = "NA"
                     End If
                 End If
 
@@ -203,8 +203,6 @@ Module modSDI12ConfigTree
     ''' returns False without setting any text.
     ''' </summary>
     Public Function DataGridView_SDI12_Validate(Optional ByRef ErrorText As String = "") As Boolean
-        Dim nRows As Integer = 0
-
         With winAdvancedPanel
             If .dataGridView_SDI12.Rows.Count = 0 Then
                 Return False

@@ -493,7 +493,7 @@ Public Class winAttachedDeviceSettings
         Else
             serial = Hex2Dec(serial)
         End If
-        UpdatedAtSerial = serial.ToString()
+        UpdatedAtSerial = serial
 
         UpdatedAtElapsedTime = 0
         UpdatedAtStart = Now()
